@@ -1,0 +1,6 @@
+''' <summary>
+''' Designer partial creates AxMSComm1 and restores its settings from resources.
+''' </summary>
+Public Class FrmComm
+
+End Class

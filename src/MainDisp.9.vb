@@ -1,0 +1,227 @@
+Imports System.ComponentModel
+
+Partial Public Class MainDisp
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' One handler serves all five buttons and branches on sender. It does not test Checked, so it
+    ''' also runs for the button being cleared. Whichever event runs last decides the labels and
+    ''' values left behind.
+    ''' </summary>
+    Private Sub RbtComm1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RbtComm1.CheckedChanged, RbtComm2.CheckedChanged, RbtComm3.CheckedChanged, RbtComm4.CheckedChanged, RbtComm5.CheckedChanged
+
+        ' Any change of system ends a pending data-clear start. It runs before the branches, so it
+        ' holds for every one of them.
+        If Data_Clearflg = True Then              'データ削除開始時
+            Data_Clearflg = False                 'データ削除開始フラグＯＦＦ
+        End If
+
+        If sender Is RbtComm1 Then
+
+            ' Systems 1 to 5 are numbered 0 to 4. Selprotcol is set every time, but ComType only
+            ' when it differs, so both end with the same value.
+            Selprotcol = 0
+            If ComType <> 0 Then
+                ComType = 0                           'システム１指定時
+                If StartPara = 0 Then
+                    StartPara = 0
+                End If
+            End If
+
+            LblSysNo1.Text = My.Resources.Resources.msg049
+            LblSysNo2.Text = My.Resources.Resources.msg050
+            LblSysNo3.Text = My.Resources.Resources.commsg015
+            LblSysNo4.Text = My.Resources.Resources.msg052
+            LblSysNo5.Text = My.Resources.Resources.msg059
+            TxtSysNo5.Text = My.Resources.Resources.csvmsg010
+
+            ' TxtSysNo5 is disabled below, so its text stays fixed for each system. System_data5
+            ' and Label2 copy it so they match the selection.
+            System_data5 = TxtSysNo5.Text
+            Label2.Text = TxtSysNo5.Text    '2013/05/28
+
+            Me.TxtSysNo1.Enabled = True
+            Me.TxtSysNo2.Enabled = True
+            Me.TxtSysNo4.Enabled = False
+            Me.TxtSysNo5.Enabled = False
+            ' The PLC checkbox and TextBox1 are shown only for systems 1 to 3. Systems 4 and 5
+            ' hide them.
+            Me.Chk_PLC.Visible = True
+            Me.TextBox1.Visible = True
+
+            ' The sheet heading starts with the same resource that was placed in TxtSysNo5, so the
+            ' heading and the box always name the same system.
+            Me.Lbl_Sheet.Text = My.Resources.csvmsg010 & vbCrLf & vbCrLf & My.Resources.msg101 & vbCrLf & My.Resources.msg102
+            Me.Lbl_Sheet2.Text = My.Resources.msg049 & vbCrLf & My.Resources.msg109 & vbCrLf & My.Resources.msg110 & vbCrLf & My.Resources.msg111 & vbCrLf & My.Resources.msg112 & vbCrLf & vbCrLf & My.Resources.msg050 & vbCrLf & My.Resources.msg113 & vbCrLf & vbCrLf & My.Resources.msg075 & vbCrLf & My.Resources.msg114 & vbCrLf & vbCrLf & My.Resources.commsg015 & vbCrLf & My.Resources.msg115
+
+
+        ElseIf sender Is RbtComm2 Then
+
+            Selprotcol = 1
+            If ComType <> 1 Then
+                ComType = 1                           'システム２指定時
+                If StartPara = 0 Then
+                    StartPara = 0
+                End If
+            End If
+
+            LblSysNo1.Text = My.Resources.Resources.msg049
+            LblSysNo2.Text = My.Resources.Resources.msg050
+            LblSysNo3.Text = My.Resources.Resources.commsg015
+            LblSysNo4.Text = My.Resources.Resources.msg052
+            LblSysNo5.Text = My.Resources.Resources.msg059
+            TxtSysNo5.Text = My.Resources.Resources.csvmsg011
+
+            System_data5 = TxtSysNo5.Text
+            Label2.Text = TxtSysNo5.Text    '2013/05/28
+
+            Me.TxtSysNo1.Enabled = True
+            Me.TxtSysNo2.Enabled = True
+            Me.TxtSysNo4.Enabled = False
+            Me.TxtSysNo5.Enabled = False
+            Me.Chk_PLC.Visible = True
+            Me.TextBox1.Visible = True
+
+            Me.Lbl_Sheet.Text = My.Resources.csvmsg011 & vbCrLf & vbCrLf & My.Resources.msg103 & vbCrLf & My.Resources.msg101 & vbCrLf & My.Resources.msg104
+            Me.Lbl_Sheet2.Text = My.Resources.msg049 & vbCrLf & My.Resources.msg109 & vbCrLf & My.Resources.msg110 & vbCrLf & My.Resources.msg111 & vbCrLf & My.Resources.msg112 & vbCrLf & vbCrLf & My.Resources.msg050 & vbCrLf & My.Resources.msg113 & vbCrLf & vbCrLf & My.Resources.msg075 & vbCrLf & My.Resources.msg114 & vbCrLf & vbCrLf & My.Resources.commsg015 & vbCrLf & My.Resources.msg115
+
+        ElseIf sender Is RbtComm3 Then
+
+            Selprotcol = 2
+            If ComType <> 2 Then
+                ComType = 2                           'システム３指定時
+                If StartPara = 0 Then
+                    StartPara = 0
+                End If
+            End If
+
+            LblSysNo1.Text = My.Resources.Resources.msg049
+            LblSysNo2.Text = My.Resources.Resources.msg050
+            LblSysNo3.Text = My.Resources.Resources.commsg015
+            LblSysNo4.Text = My.Resources.Resources.msg052
+            LblSysNo5.Text = My.Resources.Resources.msg059
+            TxtSysNo5.Text = My.Resources.Resources.csvmsg012
+
+            System_data5 = TxtSysNo5.Text
+            Label2.Text = TxtSysNo5.Text    '2013/05/28
+
+            Me.TxtSysNo1.Enabled = True
+            Me.TxtSysNo2.Enabled = True
+            Me.TxtSysNo4.Enabled = False
+            Me.TxtSysNo5.Enabled = False
+            Me.Chk_PLC.Visible = True
+            Me.TextBox1.Visible = True
+
+            Me.Lbl_Sheet.Text = My.Resources.csvmsg012 & vbCrLf & vbCrLf & My.Resources.msg101 & vbCrLf & My.Resources.msg105
+            Me.Lbl_Sheet2.Text = My.Resources.msg049 & vbCrLf & My.Resources.msg109 & vbCrLf & My.Resources.msg110 & vbCrLf & My.Resources.msg111 & vbCrLf & My.Resources.msg112 & vbCrLf & vbCrLf & My.Resources.msg050 & vbCrLf & My.Resources.msg113 & vbCrLf & vbCrLf & My.Resources.msg075 & vbCrLf & My.Resources.msg114 & vbCrLf & vbCrLf & My.Resources.commsg015 & vbCrLf & My.Resources.msg115
+
+        ElseIf sender Is RbtComm4 Then
+
+            Selprotcol = 3
+            If ComType <> 3 Then
+                ComType = 3                           'システム４指定時
+                If StartPara = 0 Then
+                    StartPara = 0
+                End If
+            End If
+
+            LblSysNo1.Text = My.Resources.Resources.msg049
+            LblSysNo2.Text = My.Resources.Resources.msg050
+            LblSysNo3.Text = My.Resources.Resources.commsg015
+            LblSysNo4.Text = My.Resources.Resources.msg052
+            LblSysNo5.Text = My.Resources.Resources.msg059
+            TxtSysNo5.Text = My.Resources.Resources.csvmsg013
+
+            System_data5 = TxtSysNo5.Text
+            Label2.Text = TxtSysNo5.Text    '2013/05/28
+
+            Me.TxtSysNo1.Enabled = True
+            Me.TxtSysNo2.Enabled = True
+            Me.TxtSysNo4.Enabled = False
+            Me.TxtSysNo5.Enabled = False
+            Me.Chk_PLC.Visible = False
+            Me.TextBox1.Visible = False
+
+            Me.Lbl_Sheet.Text = My.Resources.csvmsg013 & vbCrLf & vbCrLf & My.Resources.msg106 & vbCrLf & My.Resources.msg101 & vbCrLf & My.Resources.msg102
+            ' Unlike systems 1 to 3, this instruction text leaves out the msg075 and msg114 block.
+            Me.Lbl_Sheet2.Text = My.Resources.msg049 & vbCrLf & My.Resources.msg109 & vbCrLf & My.Resources.msg110 & vbCrLf & My.Resources.msg111 & vbCrLf & My.Resources.msg112 & vbCrLf & vbCrLf & My.Resources.msg050 & vbCrLf & My.Resources.msg113 & vbCrLf & vbCrLf & My.Resources.commsg015 & vbCrLf & My.Resources.msg115
+
+        Else
+
+            ' Any sender other than the first four buttons lands here, so RbtComm5, and any button
+            ' later added to Handles, selects system 5.
+            Selprotcol = 4                            'システム５指定時
+            If ComType <> 4 Then
+                ComType = 4                           'システム５指定時
+                If StartPara = 0 Then
+                    StartPara = 0
+                End If
+            End If
+
+            LblSysNo1.Text = My.Resources.Resources.msg049
+            LblSysNo2.Text = My.Resources.Resources.msg050
+            LblSysNo3.Text = My.Resources.Resources.commsg015
+            LblSysNo4.Text = My.Resources.Resources.msg052
+            LblSysNo5.Text = My.Resources.Resources.msg059
+            TxtSysNo5.Text = My.Resources.Resources.csvmsg030
+
+            System_data5 = TxtSysNo5.Text
+            Label2.Text = TxtSysNo5.Text    '2013/05/28
+
+            Me.TxtSysNo1.Enabled = True
+            Me.TxtSysNo2.Enabled = True
+            Me.TxtSysNo4.Enabled = False
+            Me.TxtSysNo5.Enabled = False
+            Me.Chk_PLC.Visible = False
+            Me.TextBox1.Visible = False
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Both cancel buttons set the same flag. Neither handler clears it, so it reads True until
+    ''' other code resets it.
+    ''' </summary>
+    Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
+        Cancelflg = True
+    End Sub
+
+    Private Sub BtnCancel1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel1.Click
+        Cancelflg = True
+    End Sub
+
+    Private Sub MenuStrip1_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles MenuStrip1.ItemClicked
+
+    End Sub
+
+    Private Sub OpenFileDialog1_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
+
+    End Sub
+
+    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
+        ' This reads the current cell, not e.RowIndex. A click in a column header carries row -1
+        ' but leaves the current cell unchanged, so InRow keeps the last data row.
+        InRow = DataGridView1.CurrentCell.RowIndex
+    End Sub
+
+    Private Sub ToolStripContainer1_TopToolStripPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+
+    Private Sub SplitContainer1_Panel2_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+
+    End Sub
+
+    Private Sub Menu_Comitem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_Comitem.Click
+        Try
+            ' A form closed after ShowDialog is hidden, not disposed, so it is disposed here, even
+            ' when ShowDialog throws. Any later showing needs a new instance.
+            SubDisp_Com.ShowDialog()
+        Finally
+            If SubDisp_Com IsNot Nothing Then
+                SubDisp_Com.Dispose()
+            End If
+        End Try
+    End Sub
+End Class
