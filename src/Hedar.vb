@@ -42,6 +42,18 @@ Module Hedar
 
     Public CommState As Integer     ' 通信失敗時         0:設定正常, 1:PORT不正, 2:BAUD RATE不正, 3:パリティ不正, 4:データ長不正, 5:STOP BIT不正
 
+    Public Const C_WAIT As Integer = 10      ' ポーリング待機状態
+    Public Const C_CONTINUE As Integer = 11  ' ポーリング継続状態
+
+    ' 通信方式 (ComType)
+    Public Enum TYPE
+        AB = 0
+        ASimate = 1
+        AnyWire = 2
+        SE = 3
+        Contal = 4
+    End Enum
+
     Public Const DONONE As Integer = 0   '   通信正常
     Public Const DOCONF As Integer = 1   '   エラー
 

@@ -159,7 +159,7 @@ Partial Public Class MainDisp
             End If
 
             VB.FileSystem.Input(RecCount2, MsgText1)
-            Shinko_flg(i) = Val(MsgText1)
+            Talvilio_flg(i) = Val(MsgText1)
 
             MType_No(i) = 0
             ' Max_Count ends as the last row index, so the row count is Max_Count + 1. If the file

@@ -94,7 +94,7 @@ Partial Public Class MainDisp
          Hedar.MKiki_No_old(addres_cnt) = Hedar.MKiki_No(addres_cnt)
          Hedar.MKiki_SubNo_old(addres_cnt) = Hedar.MKiki_SubNo(addres_cnt)
          Hedar.MDataItem_No_old(addres_cnt) = Hedar.MDataItem_No(addres_cnt)
-         Hedar.Shinko_flg_old(addres_cnt) = Hedar.Shinko_flg(addres_cnt)
+         Hedar.Talvilio_flg_old(addres_cnt) = Hedar.Talvilio_flg(addres_cnt)
       Next
       Select Case Hedar.ComType
          Case 1   'インターロック
@@ -170,7 +170,7 @@ Partial Public Class MainDisp
                      Hedar.MKiki_No(addres_cnt - SelRows) = Hedar.MKiki_No(addres_cnt)
                      Hedar.MKiki_SubNo(addres_cnt - SelRows) = Hedar.MKiki_SubNo(addres_cnt)
                      Hedar.MDataItem_No(addres_cnt - SelRows) = Hedar.MDataItem_No(addres_cnt)
-                     Hedar.Shinko_flg(addres_cnt - SelRows) = Hedar.Shinko_flg(addres_cnt)
+                     Hedar.Talvilio_flg(addres_cnt - SelRows) = Hedar.Talvilio_flg(addres_cnt)
 
 
                   Next
@@ -271,7 +271,7 @@ Partial Public Class MainDisp
                      Hedar.MKiki_No(i) = 0
                      Hedar.MKiki_SubNo(i) = 0
                      Hedar.MDataItem_No(i) = 0
-                     Hedar.Shinko_flg(i) = 0
+                     Hedar.Talvilio_flg(i) = 0
 
                   Next
                End If
@@ -374,7 +374,7 @@ Partial Public Class MainDisp
                   Hedar.MKiki_No(addres_cnt - Hedar.SelectClm) = Hedar.MKiki_No(addres_cnt)
                   Hedar.MKiki_SubNo(addres_cnt - Hedar.SelectClm) = Hedar.MKiki_SubNo(addres_cnt)
                   Hedar.MDataItem_No(addres_cnt - Hedar.SelectClm) = Hedar.MDataItem_No(addres_cnt)
-                  Hedar.Shinko_flg(addres_cnt - Hedar.SelectClm) = Hedar.Shinko_flg(addres_cnt)
+                  Hedar.Talvilio_flg(addres_cnt - Hedar.SelectClm) = Hedar.Talvilio_flg(addres_cnt)
 
                Else
                   Hedar.SetClm5Para(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm5Para(addres_cnt)
@@ -405,7 +405,7 @@ Partial Public Class MainDisp
                   Hedar.MKiki_No(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.MKiki_No(addres_cnt)
                   Hedar.MKiki_SubNo(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.MKiki_SubNo(addres_cnt)
                   Hedar.MDataItem_No(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.MDataItem_No(addres_cnt)
-                  Hedar.Shinko_flg(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.Shinko_flg(addres_cnt)
+                  Hedar.Talvilio_flg(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.Talvilio_flg(addres_cnt)
 
                End If
 
@@ -453,7 +453,7 @@ Partial Public Class MainDisp
                Hedar.MKiki_No(for_cnt) = 0
                Hedar.MKiki_SubNo(for_cnt) = 0
                Hedar.MDataItem_No(for_cnt) = 0
-               Hedar.Shinko_flg(for_cnt) = 0
+               Hedar.Talvilio_flg(for_cnt) = 0
 
             Next
          End If
@@ -531,7 +531,7 @@ Partial Public Class MainDisp
          Hedar.MKiki_No_old(addres_cnt) = Hedar.MKiki_No(addres_cnt + Hedar.StartNo)
          Hedar.MKiki_SubNo_old(addres_cnt) = Hedar.MKiki_SubNo(addres_cnt + Hedar.StartNo)
          Hedar.MDataItem_No_old(addres_cnt) = Hedar.MDataItem_No(addres_cnt + Hedar.StartNo)
-         Hedar.Shinko_flg_old(addres_cnt) = Hedar.Shinko_flg(addres_cnt + Hedar.StartNo)
+         Hedar.Talvilio_flg_old(addres_cnt) = Hedar.Talvilio_flg(addres_cnt + Hedar.StartNo)
       Next
 
    End Sub

@@ -105,7 +105,7 @@ Partial Public Class MainDisp
             Hedar.MKiki_No(cel + Hedar.Paste_StartNo) = Hedar.MKiki_No_old(cel)
             Hedar.MKiki_SubNo(cel + Hedar.Paste_StartNo) = Hedar.MKiki_SubNo_old(cel)
             Hedar.MDataItem_No(cel + Hedar.Paste_StartNo) = Hedar.MDataItem_No_old(cel)
-            Hedar.Shinko_flg(cel + Hedar.Paste_StartNo) = Hedar.Shinko_flg_old(cel)
+            Hedar.Talvilio_flg(cel + Hedar.Paste_StartNo) = Hedar.Talvilio_flg_old(cel)
 
             ' Outside ComType 1 the grid uses columns 0 to 5. ComType 1 also uses column 6 for the
             ' group size.
@@ -339,7 +339,7 @@ Partial Public Class MainDisp
     ''' <summary>
     ''' Moves the 500 current rows into the _old buffers and then empties them, so a following paste
     ''' can restore them. All these arrays need at least 500 entries. The M..._old arrays and
-    ''' Shinko_flg_old are not written here, so they keep whatever was stored last.
+    ''' Talvilio_flg_old are not written here, so they keep whatever was stored last.
     ''' </summary>
     Private Sub Data_clear()
         Dim rowno As Integer
@@ -376,7 +376,7 @@ Partial Public Class MainDisp
             Hedar.MKiki_No(rowno) = 0
             Hedar.MKiki_SubNo(rowno) = 0
             Hedar.MDataItem_No(rowno) = 0
-            Hedar.Shinko_flg(rowno) = 0
+            Hedar.Talvilio_flg(rowno) = 0
 
         Next rowno
         ' System_data1 to 4 are cleared only while Data_Clearflg is set. From

@@ -1,0 +1,69 @@
+Imports System.IO
+Imports R = GARVINOR.My.Resources.Resources
+
+Public Class StartTests
+    Public Sub New()
+        Ui.Reset()
+    End Sub
+
+    <Fact>
+    Public Sub StartShowsFirstPageWithResourceTextsAndMakesSetdata()
+        SaveSetting(GARVINOR.Hedar.REGNAME1, GARVINOR.Hedar.REGNAME2, "Port_Check", "OK")
+        SaveSetting(GARVINOR.Hedar.REGNAME1, GARVINOR.Hedar.REGNAME2, "Port", "COM3")
+        Dim form = Ui.Main()
+        Ui.Run(Sub()
+                   Assert.Equal(R.msg048, form.Text)
+                   Assert.Equal(R.btnmsg002, form.Btn_Next.Text)
+                   Assert.Equal(1, form.TabControl1.TabPages.Count)
+                   Assert.Equal(R.ResourceManager.GetString("tabmsg001"), form.TabControl1.TabPages(0).Text)
+                   Assert.Equal("COM3", form.Lbl_Port02.Text)
+               End Sub)
+        Assert.True(Directory.Exists(System.IO.Path.Combine(GARVINOR.My.MyProject.Application.Info.DirectoryPath, "Setdata")))
+    End Sub
+
+    <Fact>
+    Public Sub NextAndBackWalkThePagesAndEmptySystemNumberIsRefused()
+        Dim form = Ui.Main()
+        Ui.Run(Sub()
+                   form.RbtPara1.Checked = True
+                   form.Btn_Next.PerformClick()
+                   Assert.Equal(1, form.TabControl1.SelectedIndex)
+                   form.Btn_Back.PerformClick()
+                   Assert.Equal(0, form.TabControl1.SelectedIndex)
+                   form.Btn_Next.PerformClick()
+                   form.Btn_Next.PerformClick()
+                   Assert.Equal(2, form.TabControl1.SelectedIndex)
+                   form.TxtSysNo1.Text = ""
+                   form.TxtSysNo2.Text = "5"
+                   form.Btn_Next.PerformClick()
+                   Assert.Equal(2, form.TabControl1.SelectedIndex)
+                   Assert.Equal(3, form.TabControl1.TabPages.Count)
+               End Sub)
+        Assert.Equal({R.msg107}, Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub RbtComm4ChoosesSystemFour()
+        Dim form = Ui.Main()
+        Ui.Run(Sub()
+                   form.RbtComm4.Checked = True
+                   Assert.Equal(3, GARVINOR.Hedar.ComType)
+                   Assert.Equal(R.csvmsg013, form.TxtSysNo5.Text)
+                   Assert.Equal(R.csvmsg013, form.Label2.Text)
+                   Assert.StartsWith(R.csvmsg013 & vbCrLf & vbCrLf & R.msg106, form.Lbl_Sheet.Text)
+                   Assert.False(form.TxtSysNo4.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VersionShowsTheProgramVersion()
+        Dim shown As String = Nothing
+        Dim form = Ui.Main()
+        Ui.OnDialog = Sub(dialog)
+                          shown = CType(dialog, GARVINOR.SubDisp_About).Label5.Text
+                          dialog.Close()
+                      End Sub
+        Ui.Run(Sub() form.Menu_Version.PerformClick())
+        Assert.Equal(GetType(GARVINOR.MainDisp).Assembly.GetName().Version.ToString(), shown)
+    End Sub
+End Class
