@@ -43,6 +43,24 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub SystemNumbersOutOfRuleAreRefused()
+        Dim form = Ui.Main()
+        Dim cases = {({"10", "", R.msg108}), ({"10", "10", R.msg118}), ({"10", "12", R.msg116}), ({"1000", "600", R.msg117})}
+        Ui.Run(Sub()
+                   form.RbtPara1.Checked = True
+                   form.Btn_Next.PerformClick()
+                   form.Btn_Next.PerformClick()
+                   For Each c In cases
+                       form.TxtSysNo1.Text = c(0)
+                       form.TxtSysNo2.Text = c(1)
+                       form.Btn_Next.PerformClick()
+                       Assert.Equal(2, form.TabControl1.SelectedIndex)
+                   Next
+               End Sub)
+        Assert.Equal(cases.Select(Function(c) c(2)), Ui.Messages)
+    End Sub
+
+    <Fact>
     Public Sub RbtComm4ChoosesSystemFour()
         Dim form = Ui.Main()
         Ui.Run(Sub()
