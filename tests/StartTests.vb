@@ -74,6 +74,28 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub PlcRowsAndModbusChoiceShapeTheTable()
+        Dim form = Ui.Main()
+        Ui.Run(Sub()
+                   form.RbtPara1.Checked = True
+                   form.Btn_Next.PerformClick()
+                   form.RbtComm1.Checked = True
+                   form.Btn_Next.PerformClick()
+                   form.TxtSysNo1.Text = "10"
+                   form.TxtSysNo2.Text = "100"
+                   form.Rdb_2.Checked = True
+                   form.Chk_PLC.Checked = True
+                   form.TextBox1.Text = "5"
+                   form.Btn_Next.PerformClick()
+                   Assert.Equal(3, form.TabControl1.SelectedIndex)
+                   Assert.Equal("1", GARVINOR.Hedar.Modbus_flg)
+                   Assert.Equal(4, GARVINOR.Hedar.Max_Count)
+                   Assert.Equal(5, form.DataGridView1.Rows.Count)
+                   Assert.Equal("104", form.DataGridView1.Rows(4).Cells(0).Value)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub VersionShowsTheProgramVersion()
         Dim shown As String = Nothing
         Dim form = Ui.Main()
