@@ -61,6 +61,41 @@ Partial Public Class MainDisp
         ' Output mode replaces any previous contents of the file.
         FileOpen(FileNumber, "Backup.dat", OpenMode.Output)
 
+        DataWrite(FileNumber)
+        FileClose(FileNumber)
+
+        '書込みが完了した時点で属性を読み取り専用にする。
+        File.SetAttributes(FilePath, FileAttributes.ReadOnly)
+
+        '2019/06/12 追記（開始）
+
+        ' 初期起動のポート情報をレジストに書き込む(終了時)
+        Call SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port", Port)
+        ' SaveSetting writes under the current user's VB and VBA Program Settings registry key.
+        Call SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port_Check", Port_Check)
+
+        '2019/06/12 追記（終了）
+        monitorEnd = True
+        ' Leaving here keeps the normal path from falling into the error handler.
+        Exit Sub
+
+' Any error during the save lands here. The handler closes the file, restores read-only, and then
+' End stops the program at once, without further form events.
+ErrEndPro:
+        FileClose(FileNumber)
+        File.SetAttributes(FilePath, FileAttributes.ReadOnly)
+        monitorEnd = True
+        End
+    End Sub
+
+    '************************************************************************************************
+    '*  名称                :   DataWrite
+    '*  機能                :   Writes the records of Backup.dat (also File > Save)
+    '*  引数                :   FileNumber As Integer (a file opened for Output)
+    '*  復帰値              :   
+    '************************************************************************************************
+    Private Sub DataWrite(ByVal FileNumber As Integer)
+
         ' For ComType 3 and 4, Max_Count is clamped to 24, which is 25 channels because the loops
         ' run 0 To Max_Count inclusive. This changes the shared value, not just a local copy.
         Select Case ComType
@@ -149,7 +184,7 @@ Partial Public Class MainDisp
         End Select
 
         ' Every index from 0 to Max_Count is read from the grid, so the grid must have at least
-        ' Max_Count + 1 rows. Otherwise the error jumps to ErrEndPro.
+        ' Max_Count + 1 rows. Otherwise the error goes back to the caller.
         For i = 0 To Max_Count
 
             'チャネルNo.
@@ -235,30 +270,6 @@ Partial Public Class MainDisp
                 End If
             End If
         Next i
-        FileClose(FileNumber)
-
-        '書込みが完了した時点で属性を読み取り専用にする。
-        File.SetAttributes(FilePath, FileAttributes.ReadOnly)
-
-        '2019/06/12 追記（開始）
-
-        ' 初期起動のポート情報をレジストに書き込む(終了時)
-        Call SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port", Port)
-        ' SaveSetting writes under the current user's VB and VBA Program Settings registry key.
-        Call SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port_Check", Port_Check)
-
-        '2019/06/12 追記（終了）
-        monitorEnd = True
-        ' Leaving here keeps the normal path from falling into the error handler.
-        Exit Sub
-
-' Any error during the save lands here. The handler closes the file, restores read-only, and then
-' End stops the program at once, without further form events.
-ErrEndPro:
-        FileClose(FileNumber)
-        File.SetAttributes(FilePath, FileAttributes.ReadOnly)
-        monitorEnd = True
-        End
     End Sub
 
     '************************************************************************************************
@@ -505,6 +516,47 @@ ErrEndPro:
         If Set_Cancelflg = True Then
             ' The flag is cleared afterwards so a cancel does not carry over into the next action.
             Set_Cancelflg = False
+        End If
+
+    End Sub
+
+    '************************************************************************************************
+    '*  名称                :   FileSave
+    '*  機能                :   Asks for a CSV file in Setdata and writes the data to it
+    '*  引数                :   
+    '*  復帰値              :   
+    '************************************************************************************************
+    Private Sub FileSave()
+
+        Dim FileNumber As Integer
+
+        SaveFileDialog1.InitialDirectory = My.Application.Info.DirectoryPath & "\Setdata"
+        SaveFileDialog1.Filter = "CSV (*.csv)|*.csv"
+        ' A cancel is told to the caller through Set_Cancelflg.
+        If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then
+            Set_Cancelflg = True
+            Exit Sub
+        End If
+
+        FileNumber = FreeFile()
+        FileOpen(FileNumber, SaveFileDialog1.FileName, OpenMode.Output)
+        DataWrite(FileNumber)
+        FileClose(FileNumber)
+
+    End Sub
+
+    '************************************************************************************************
+    '*  名称                :   Menu_FileLoad_Click
+    '*  機能                :   Asks for a CSV file in Setdata and loads it as FileLoad1 loads Backup.dat
+    '*  引数                :   sender As System.Object, e As System.EventArgs
+    '*  復帰値              :   
+    '************************************************************************************************
+    Private Sub Menu_FileLoad_Click(sender As System.Object, e As System.EventArgs) Handles Menu_FileLoad.Click
+
+        OpenFileDialog1.InitialDirectory = My.Application.Info.DirectoryPath & "\Setdata"
+        OpenFileDialog1.Filter = "CSV (*.csv)|*.csv"
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            FileLoad1(OpenFileDialog1.FileName)
         End If
 
     End Sub

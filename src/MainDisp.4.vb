@@ -5,12 +5,13 @@ Partial Public Class MainDisp
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Loads Backup.dat into the header controls and the 500-slot row arrays, then fills the grid.
-    ''' Fields are read strictly in file order, so adding, dropping or reordering any field shifts
-    ''' every value after it. Any failure jumps to Err_, which shows msg009, closes the file and
-    ''' clears Load_flg and Color_Flg. Values assigned before the failure are left in place.
+    ''' Loads Backup.dat (or the file given) into the header controls and the 500-slot row arrays,
+    ''' then fills the grid. Fields are read strictly in file order, so adding, dropping or
+    ''' reordering any field shifts every value after it. Any failure jumps to Err_, which shows
+    ''' msg009, closes the file and clears Load_flg and Color_Flg. Values assigned before the
+    ''' failure are left in place; the grid is rebuilt only after the whole file is read.
     ''' </summary>
-    Private Sub FileLoad1()
+    Private Sub FileLoad1(Optional ByVal FileName As String = "Backup.dat")
 
         Dim RecCount2 As Integer        'ファイル番号
         Dim MsgText1 As String            '編集したレコード文字列
@@ -24,7 +25,6 @@ Partial Public Class MainDisp
 
         On Error GoTo Err_
 
-        DataGridView1.Columns.Clear()
         ' Backup.dat is opened by a relative name, so the current drive and folder are moved to
         ' the application folder first.
         ChDrive(My.Application.Info.DirectoryPath)
@@ -36,7 +36,7 @@ Partial Public Class MainDisp
         'ファイル1（一覧表）読み込み
         RecCount2 = CStr(VB.FileSystem.FreeFile())
         'ファイルオープン処理
-        VB.FileSystem.FileOpen(RecCount2, "Backup.dat", OpenMode.Input)
+        VB.FileSystem.FileOpen(RecCount2, FileName, OpenMode.Input)
         'タイトルの読み込み
         VB.FileSystem.Input(RecCount2, MsgText1)
         ' The title takes two fields.
@@ -181,6 +181,7 @@ Partial Public Class MainDisp
                 End If
         End Select
 
+        DataGridView1.Columns.Clear()
         DataGridViewMake()
 
         ' The grid built by DataGridViewMake must have at least Max_Count + 1 rows.

@@ -3,7 +3,3 @@ Partial Class SubDisp_Set
     Private Sub Cmb_Kiki_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 End Class
-Partial Class MainDisp
-    Private Sub FileSave()
-    End Sub
-End Class
