@@ -78,10 +78,10 @@ Public Class SubDisp_Com
         Dim str As String = Microsoft.VisualBasic.Left(Rdata, 1)
         ' Both ACK and NAK replies show OK. Any other reply, including an empty one, shows NG and
         ' clears the main window's port label.
-        If str = ACK Then                                                                                                   'ＯＫ
+        If str = Chr(ACK) Then                                                                                              'ＯＫ
             Lbl_Check.Text = "OK"
             MainDisp.Lbl_Port02.Text = Hedar.Port
-        ElseIf str = NAK Then                                                                                               '異常終了
+        ElseIf str = Chr(NAK) Then                                                                                          '異常終了
             Lbl_Check.Text = "OK"
             MainDisp.Lbl_Port02.Text = Hedar.Port
         Else                                                                                                                'なし
