@@ -482,9 +482,7 @@ Partial Public Class MainDisp
       For Each objCell In DataGridView1.SelectedRows
          If boFirstFlag = False Then
             Hedar.EndNo = objCell.Index
-            If Hedar.ComType = 1 Then
-               Hedar.StartNo = objCell.Index
-            End If
+            Hedar.StartNo = objCell.Index
             boFirstFlag = True
          Else
             Hedar.StartNo = objCell.Index
@@ -498,8 +496,7 @@ Partial Public Class MainDisp
          Hedar.StartNo = Hedar.BackupNo
       End If
       boFirstFlag = False
-      ' SelectClm is the inclusive span. Outside ComType 1 a single selected row leaves StartNo at
-      ' 0, so selecting row 4 alone copies rows 0 to 4.
+      ' SelectClm is the inclusive span, so a single selected row copies that row alone.
       Hedar.SelectClm = Hedar.EndNo - Hedar.StartNo + 1
       For addres_cnt = 0 To Hedar.SelectClm - 1
          Hedar.SetClm5Para_old(addres_cnt) = Hedar.SetClm5Para(addres_cnt + Hedar.StartNo)

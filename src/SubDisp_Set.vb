@@ -1620,6 +1620,30 @@ L1:
     End Sub
 
     ''' <summary>
+    ''' Entry 0 (Talvilio), or no entry, hides the data item combo. A device entry fills it with the
+    ''' lines of its file in the Device folder and shows it while protocol 1 is chosen.
+    ''' </summary>
+    Private Sub Cmb_Kiki_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim fnm As String
+        Dim Fno, Cnt, i As Integer
+
+        If Cmb_Kiki.SelectedIndex < 1 Then
+            Cmb_Dataitem.Visible = False
+            Exit Sub
+        End If
+        fnm = My.Application.Info.DirectoryPath & "\Device\" & Cmb_Kiki.SelectedItem & ".csv"
+        Cmb_Dataitem.Items.Clear()
+        Cnt = CntRec(fnm, False)
+        Fno = FreeFile()
+        FileOpen(Fno, fnm, OpenMode.Input)
+        For i = 1 To Cnt
+            Cmb_Dataitem.Items.Add(LineInput(Fno))
+        Next
+        FileClose(Fno)
+        Cmb_Dataitem.Visible = Rdb_Protocol1.Checked
+    End Sub
+
+    ''' <summary>
     ''' Skips its first run after Load clears Kiki_flg. After that, unit 95 without Modbus or unit 0
     ''' with Modbus is refused, and the stored unit is restored, using 1 when the stored unit is 0.
     ''' </summary>

@@ -86,7 +86,7 @@ Public Module Ui
                 Dim buttons As Button() = form.GetType().GetField("buttons", flags).GetValue(form)
                 Dim pressed As Boolean = False
                 For Each b As Button In buttons
-                    If b IsNot Nothing AndAlso b.DialogResult = Answer Then b.PerformClick() : pressed = True : Exit For
+                    If b IsNot Nothing AndAlso (b.DialogResult = Answer OrElse b.Text = Answer.ToString()) Then b.PerformClick() : pressed = True : Exit For
                 Next
                 If Not pressed Then form.Close()
             ElseIf form.Modal AndAlso OnDialog IsNot Nothing Then

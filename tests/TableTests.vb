@@ -1,0 +1,162 @@
+Imports R = GARVINOR.My.Resources.Resources
+
+Public Class TableTests
+    Public Sub New()
+        Ui.Reset()
+    End Sub
+
+    ''' <summary>New table, system 1, system numbers 1000/100, no preset rows: page 4 opens empty.</summary>
+    Private Function Page4() As GARVINOR.MainDisp
+        Dim form = Ui.Main()
+        Ui.Run(Sub()
+                   form.RbtPara1.Checked = True
+                   form.Btn_Next.PerformClick()
+                   form.RbtComm1.Checked = True
+                   form.Btn_Next.PerformClick()
+                   form.TxtSysNo1.Text = "1000"
+                   form.TxtSysNo2.Text = "100"
+                   form.TextBox1.Text = "0"
+                   form.Btn_Next.PerformClick()
+               End Sub)
+        Return form
+    End Function
+
+    ''' <summary>Opens SubDisp_Set through a menu item and lets fill work in it, posted so that its
+    ''' message boxes get answered. The dialog is the same instance each time, so the harness is
+    ''' given time to see it close.</summary>
+    Private Sub Dialog(ByVal item As ToolStripMenuItem, ByVal fill As Action(Of GARVINOR.SubDisp_Set))
+        Ui.OnDialog = Sub(d) d.BeginInvoke(New MethodInvoker(Sub() fill(CType(d, GARVINOR.SubDisp_Set))))
+        Ui.Run(Sub() item.PerformClick())
+        Ui.Pump(100)
+    End Sub
+
+    ''' <summary>Adds a Talvilio row with data address "00" &amp; channel.</summary>
+    Private Sub AddRow(ByVal form As GARVINOR.MainDisp, ByVal channel As String)
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.Cmb_Kiki.SelectedIndex = 0
+                                            d.TxtDataNo2.Text = "00" & channel
+                                            d.TxtDataNo3.Text = channel
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+    End Sub
+
+    Private Function Rows(ByVal form As GARVINOR.MainDisp) As String()
+        Dim all As String() = Nothing
+        Ui.Run(Sub() all = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(
+                   Function(row) String.Join("|", row.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.Value))).ToArray())
+        Return all
+    End Function
+
+    Private Sub SelectRow(ByVal form As GARVINOR.MainDisp, ByVal index As Integer)
+        form.DataGridView1.ClearSelection()
+        form.DataGridView1.CurrentCell = form.DataGridView1.Rows(index).Cells(0)
+        form.DataGridView1.Rows(index).Selected = True
+    End Sub
+
+    <Fact>
+    Public Sub AddAppendsTheRowTheDialogFillsFromTheRowAbove()
+        Dim form = Page4()
+        AddRow(form, "12")
+        Dialog(form.ToolStripMenuItem1, Sub(d) d.BtnSet.PerformClick())
+        Assert.Equal({"100|RW|00|00|0012|12", "101|RW|00|00|0012|12"}, Rows(form))
+        Assert.Empty(Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub AddTakesTheDataAddressOfADeviceItem()
+        Dim items As Object() = Nothing
+        Dim shown As Boolean
+        Dim form = Page4()
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.Cmb_Kiki.SelectedItem = "01_Unit"
+                                            items = d.Cmb_Dataitem.Items.Cast(Of Object)().ToArray()
+                                            shown = d.Cmb_Dataitem.Visible
+                                            ' The first item pick after the start only arms the copy (OldData_flg).
+                                            d.Cmb_Dataitem.SelectedIndex = 0
+                                            d.Cmb_Dataitem.SelectedIndex = 2
+                                            d.TxtDataNo3.Text = "5"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Assert.Equal({"0001,Status", "0002,Value", "0003,Setting", "0004,Alarm"}, items)
+        Assert.True(shown)
+        Assert.Equal({"100|RW|00|00|0003|5"}, Rows(form))
+        Assert.Equal(2, GARVINOR.Hedar.MDataItem_No(0))
+    End Sub
+
+    <Fact>
+    Public Sub AddRefusesChannelOne()
+        Dim channel As String = Nothing
+        Dim form = Page4()
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.Cmb_Kiki.SelectedIndex = 0
+                                            d.TxtDataNo3.Text = "1"
+                                            d.BtnSet.PerformClick()
+                                            channel = d.TxtDataNo3.Text
+                                            d.BtnCancel.PerformClick()
+                                        End Sub)
+        Assert.Equal({R.msg081}, Ui.Messages)
+        Assert.Equal("", channel)
+        Assert.Empty(Rows(form))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeRewritesTheCurrentRow()
+        Dim shown As String = Nothing
+        Dim form = Page4()
+        AddRow(form, "12")
+        AddRow(form, "13")
+        Ui.Run(Sub() SelectRow(form, 0))
+        Dialog(form.ToolStripMenuItem2, Sub(d)
+                                            shown = d.TxtDataNo3.Text
+                                            d.TxtDataNo3.Text = "20"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Assert.Equal("12", shown)
+        Assert.Equal({"100|RW|00|00|0012|20", "101|RW|00|00|0013|13"}, Rows(form))
+    End Sub
+
+    <Fact>
+    Public Sub InsertAddsARowAndRenumbersTheAddresses()
+        Dim form = Page4()
+        AddRow(form, "12")
+        AddRow(form, "13")
+        Ui.Answer = DialogResult.Yes
+        Ui.Run(Sub()
+                   SelectRow(form, 1)
+                   form.ToolStripMenuItem3.PerformClick()
+               End Sub)
+        Assert.Equal({"100|RW|00|00|0012|12", "101|RW||||", "102|RW|00|00|0013|13"}, Rows(form))
+        Assert.Equal({R.msg025}, Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub CutRemovesTheSelectedRow()
+        Dim form = Page4()
+        AddRow(form, "12")
+        AddRow(form, "13")
+        AddRow(form, "14")
+        Ui.Answer = DialogResult.Yes
+        Ui.Run(Sub()
+                   SelectRow(form, 1)
+                   form.ToolStripMenuItem4.PerformClick()
+               End Sub)
+        Assert.Equal({"100|RW|00|00|0012|12", "102|RW|00|00|0014|14"}, Rows(form))
+        Assert.Equal(1, GARVINOR.Hedar.Max_Count)
+    End Sub
+
+    <Fact>
+    Public Sub CopyAndPasteARow()
+        Dim form = Page4()
+        AddRow(form, "12")
+        AddRow(form, "13")
+        AddRow(form, "14")
+        Ui.Run(Sub()
+                   SelectRow(form, 1)
+                   form.ToolStripMenuItem5.PerformClick()
+                   SelectRow(form, 2)
+                   form.ToolStripMenuItem6.PerformClick()
+               End Sub)
+        Assert.Empty(Ui.Messages)
+        Assert.Equal({"100|RW|00|00|0012|12", "101|RW|00|00|0013|13", "101|RW|00|00|0013|13"}, Rows(form))
+    End Sub
+End Class
