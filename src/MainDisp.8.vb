@@ -146,7 +146,7 @@ Partial Public Class MainDisp
                     Case Else
                         ' Numbering starts at 2, so the third pasted row gets "4".
                         Hedar.SetClm3Para(cel + Hedar.Paste_StartNo) = Format(2 + cel, "")
-                        DataGridView1.Rows(cel).Cells(5).Value = Hedar.SetClm3Para(cel)
+                        DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(5).Value = Hedar.SetClm3Para(cel + Hedar.Paste_StartNo)
                 End Select
             Else
 
@@ -305,7 +305,7 @@ Partial Public Class MainDisp
                         Hedar.SetClm6Para(cel + Hedar.Paste_StartNo) = Hedar.SetClm6Para(cel + Hedar.Paste_StartNo)
 
                         For celNum = 0 To 6
-                            DataGridView1.Rows(cel).Cells(celNum).ReadOnly = True
+                            DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(celNum).ReadOnly = True
 
                         Next celNum
                     End If

@@ -5,13 +5,13 @@ Public Class TableTests
         Ui.Reset()
     End Sub
 
-    ''' <summary>New table, system 1, system numbers 1000/100, no preset rows: page 4 opens empty.</summary>
-    Private Function Page4() As GARVINOR.MainDisp
+    ''' <summary>New table, the given system (1 by default), system numbers 1000/100: page 4 opens, empty for system 1.</summary>
+    Private Function Page4(Optional ByVal system As Integer = 1) As GARVINOR.MainDisp
         Dim form = Ui.Main()
         Ui.Run(Sub()
                    form.RbtPara1.Checked = True
                    form.Btn_Next.PerformClick()
-                   form.RbtComm1.Checked = True
+                   CType(form.Controls.Find("RbtComm" & system, True)(0), RadioButton).Checked = True
                    form.Btn_Next.PerformClick()
                    form.TxtSysNo1.Text = "1000"
                    form.TxtSysNo2.Text = "100"
@@ -47,10 +47,22 @@ Public Class TableTests
         Return all
     End Function
 
-    Private Sub SelectRow(ByVal form As GARVINOR.MainDisp, ByVal index As Integer)
+    Private Sub SelectRow(ByVal form As GARVINOR.MainDisp, ByVal index As Integer, Optional ByVal count As Integer = 1)
         form.DataGridView1.ClearSelection()
         form.DataGridView1.CurrentCell = form.DataGridView1.Rows(index).Cells(0)
-        form.DataGridView1.Rows(index).Selected = True
+        For i = index To index + count - 1
+            form.DataGridView1.Rows(i).Selected = True
+        Next
+    End Sub
+
+    ''' <summary>Copies count rows from row source on (menu 5) and pastes them from row target on (menu 6).</summary>
+    Private Sub CopyPaste(ByVal form As GARVINOR.MainDisp, ByVal source As Integer, ByVal target As Integer, Optional ByVal count As Integer = 1)
+        Ui.Run(Sub()
+                   SelectRow(form, source, count)
+                   form.ToolStripMenuItem5.PerformClick()
+                   SelectRow(form, target, count)
+                   form.ToolStripMenuItem6.PerformClick()
+               End Sub)
     End Sub
 
     <Fact>
@@ -150,13 +162,30 @@ Public Class TableTests
         AddRow(form, "12")
         AddRow(form, "13")
         AddRow(form, "14")
-        Ui.Run(Sub()
-                   SelectRow(form, 1)
-                   form.ToolStripMenuItem5.PerformClick()
-                   SelectRow(form, 2)
-                   form.ToolStripMenuItem6.PerformClick()
-               End Sub)
+        CopyPaste(form, 1, 2)
         Assert.Empty(Ui.Messages)
         Assert.Equal({"100|RW|00|00|0012|12", "101|RW|00|00|0013|13", "101|RW|00|00|0013|13"}, Rows(form))
+    End Sub
+
+    <Fact>
+    Public Sub PasteOnSystem4ShowsTheStoredChannel()
+        Dim form = Page4(4)
+        CopyPaste(form, 1, 2)
+        Assert.Equal(GARVINOR.Hedar.SetClm3Para(2), Rows(form)(2).Split("|"c)(5))
+    End Sub
+
+    <Fact>
+    Public Sub PasteOfABlockLocksItsOwnRowsOnSystem2()
+        Dim locked As Boolean() = Nothing
+        Dim form = Page4(2)
+        AddRow(form, "12")
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.TxtDataNo6.Text = "2"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        AddRow(form, "14")
+        CopyPaste(form, 1, 3, 2)
+        Ui.Run(Sub() locked = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).ReadOnly).ToArray())
+        Assert.Equal({False, False, True, False, True}, locked)
     End Sub
 End Class
