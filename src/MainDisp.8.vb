@@ -144,8 +144,8 @@ Partial Public Class MainDisp
                     Case Is = 2
                         DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(2).Value = Hedar.SetClm4Para(cel + Hedar.Paste_StartNo)
                     Case Else
-                        ' Numbering starts at 2, so the third pasted row gets "4".
-                        Hedar.SetClm3Para(cel + Hedar.Paste_StartNo) = Format(2 + cel, "")
+                        ' Numbering starts at 2 from the first row, so row 2 gets "4".
+                        Hedar.SetClm3Para(cel + Hedar.Paste_StartNo) = Format(2 + cel + Hedar.Paste_StartNo, "")
                         DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(5).Value = Hedar.SetClm3Para(cel + Hedar.Paste_StartNo)
                 End Select
             Else

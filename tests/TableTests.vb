@@ -171,7 +171,8 @@ Public Class TableTests
     Public Sub PasteOnSystem4ShowsTheStoredChannel()
         Dim form = Page4(4)
         CopyPaste(form, 1, 2)
-        Assert.Equal(GARVINOR.Hedar.SetClm3Para(2), Rows(form)(2).Split("|"c)(5))
+        Assert.Equal("4", GARVINOR.Hedar.SetClm3Para(2))
+        Assert.Equal("4", Rows(form)(2).Split("|"c)(5))
     End Sub
 
     <Fact>
