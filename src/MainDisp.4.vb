@@ -16,10 +16,6 @@ Partial Public Class MainDisp
         Dim MsgText1 As String            '編集したレコード文字列
 
         Dim i As Integer
-        Dim wData As Integer
-        Dim wClm5Data As String
-        Dim wPara As Integer
-        Dim Color_Cnt As Integer
         Dim wBuff As String
 
         On Error GoTo Err_
@@ -169,6 +165,36 @@ Partial Public Class MainDisp
             i = i + 1
             Application.DoEvents()
         Loop
+        Hedar.Load_flg = False
+        VB.FileSystem.FileClose(RecCount2)
+
+        LoadDataDisp()
+
+        Exit Sub
+Err_:
+        VB.MsgBox(My.Resources.msg009, MsgBoxStyle.Critical, My.Resources.msg008)
+
+        VB.FileSystem.FileClose(RecCount2)
+
+        Hedar.Load_flg = False
+        Hedar.Color_Flg = False
+
+    End Sub
+
+    ''' <summary>
+    ''' Shows the rows held in the SetClm arrays, 0 to Max_Count, in the grid and opens the pages up
+    ''' to the table, as a loaded file is shown. FileLoad1 and BtnRead_Click call it after filling
+    ''' the arrays, ComType and the system data.
+    ''' </summary>
+    Private Sub LoadDataDisp()
+
+        Dim MsgText1 As String = Nothing
+        Dim i As Integer
+        Dim wData As Integer
+        Dim wClm5Data As String
+        Dim wPara As Integer
+        Dim Color_Cnt As Integer
+
         '最大値の保存
         Hedar.Max_Count2 = Hedar.Max_Count
 
@@ -356,9 +382,6 @@ Partial Public Class MainDisp
             Next i
         End If
 
-        Hedar.Load_flg = False
-        VB.FileSystem.FileClose(RecCount2)
-
         Hedar.ComType_old = Hedar.ComType
         Hedar.StartPara = 1
         Hedar.StartPara_flg = False
@@ -393,15 +416,6 @@ Partial Public Class MainDisp
         RbtComm2.Enabled = False
         RbtComm3.Enabled = False
         RbtComm4.Enabled = False
-
-        Exit Sub
-Err_:
-        VB.MsgBox(My.Resources.msg009, MsgBoxStyle.Critical, My.Resources.msg008)
-
-        VB.FileSystem.FileClose(RecCount2)
-
-        Hedar.Load_flg = False
-        Hedar.Color_Flg = False
 
     End Sub
 

@@ -180,6 +180,108 @@ Partial Public Class MainDisp
     End Sub
 
     ''' <summary>
+    ''' Writes the system data as data number "000" and rows 0 to Max_Count as "001" on (grid
+    ''' columns 0 to 5) to the unit. It stops on BtnCancel after the current row, or with a message
+    ''' when a reply is not ACK.
+    ''' </summary>
+    Private Sub BtnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnWrite.Click
+        Dim Rdata As String
+        Dim i As Integer
+
+        Cancelflg = False
+        WaitBar.Value = 0
+        Comm.PortOpen()
+        Transmission_flg = True                 '通信中
+        DataRW = "W"
+        DataNo = "000"                          'システムデータ
+        Rdata = Sendcomm(TxtSysNo1.Text, TxtSysNo2.Text, Modbus_flg, TxtSysNo4.Text, Format(ComType, ""), 3)
+        i = 0
+        Do While RW_Disp(Rdata) And i <= Max_Count
+            With DataGridView1.Rows(i)
+                Rdata = Sendcomm2(Format(i + 1, "000"), .Cells(0).Value, .Cells(1).Value, .Cells(2).Value, .Cells(3).Value, .Cells(4).Value, .Cells(5).Value, 3)
+            End With
+            i = i + 1
+            WaitBar.Value = i
+            Label5.Text = Format(i)
+        Loop
+        Comm.PortClose()
+        Transmission_flg = False
+        If Not Cancelflg And Strings.Left(Rdata, 1) <> Chr(ACK) Then
+            MsgBox(My.Resources.errmsg004, MsgBoxStyle.Critical, My.Resources.msg047)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reads the system data ("000") and then the rows ("001" on) from the unit until it answers
+    ''' NAK, and shows them as a loaded file is shown. BtnCancel1 stops it; a reply that is neither
+    ''' gives a message.
+    ''' </summary>
+    Private Sub BtnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnRead.Click
+        Dim RbtComm() As RadioButton = {RbtComm1, RbtComm2, RbtComm3, RbtComm4, RbtComm5}
+        Dim wField() As String
+        Dim Rdata As String
+        Dim i As Integer
+
+        Cancelflg = False
+        WaitBar.Value = 0
+        Comm.PortOpen()
+        Transmission_flg = True                 '通信中
+        DataRW = "R"
+        DataNo = "000"                          'システムデータ
+        Rdata = Sendcomm("", "", "", "", "", 3)
+        i = 0
+        ' Reply i answers data number i: "000" the system data, then row i - 1.
+        Do While RW_Disp(Rdata)
+            wField = Split(Replace(Rdata, Chr(CR), ""), ",")
+            If i = 0 Then
+                TxtSysNo1.Text = wField(1)
+                System_data1 = wField(1)
+                TxtSysNo2.Text = wField(2)
+                System_data2 = wField(2)
+                Modbus_flg = wField(3)
+                System_data3 = wField(3)
+                TxtSysNo4.Text = wField(4)
+                System_data4 = wField(4)
+                ComType = Val(wField(5))
+                RbtComm(ComType).Checked = True
+            Else
+                SetClm5Para(i - 1) = wField(1)
+                SetClm1Para(i - 1) = wField(2)
+                SetClm4Para(i - 1) = wField(3)
+                SetClm45Para(i - 1) = wField(4)
+                SetClm2Para(i - 1) = wField(5)
+                SetClm3Para(i - 1) = wField(6)
+                WaitBar.Value = i
+                Label5.Text = Format(i)
+            End If
+            Rdata = Sendcomm2(Format(i + 1, "000"), "", "", "", "", "", "", 3)
+            i = i + 1
+        Loop
+        Comm.PortClose()
+        Transmission_flg = False
+        If Not Cancelflg Then
+            If i > 0 And Strings.Left(Rdata, 1) = Chr(NAK) Then
+                Max_Count = i - 2
+                Read_flg = False
+                LoadDataDisp()
+            Else
+                MsgBox(My.Resources.errmsg004, MsgBoxStyle.Critical, My.Resources.msg058)
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the last frames sent and received and lets the cancel buttons in; True while the
+    ''' exchange may go on (not cancelled and the reply is ACK).
+    ''' </summary>
+    Private Function RW_Disp(ByVal Rdata As String) As Boolean
+        LblWrite2.Text = Disp_Wxdata(Send_Data)
+        LblRead2.Text = Disp_Rxdata(Recive_Data)
+        Application.DoEvents()
+        RW_Disp = Not Cancelflg And Strings.Left(Rdata, 1) = Chr(ACK)
+    End Function
+
+    ''' <summary>
     ''' Both cancel buttons set the same flag. Neither handler clears it, so it reads True until
     ''' other code resets it.
     ''' </summary>

@@ -232,6 +232,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property errmsg004() As String
+            Get
+                Return ResourceManager.GetString("errmsg004", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property lblmsg001() As String
             Get
                 Return ResourceManager.GetString("lblmsg001", resourceCulture)
