@@ -188,12 +188,7 @@ Partial Public Class MainDisp
         Dim Rdata As String
         Dim i As Integer
 
-        Cancelflg = False
-        WaitBar.Value = 0
-        Comm.PortOpen()
-        Transmission_flg = True                 '通信中
-        DataRW = "W"
-        DataNo = "000"                          'システムデータ
+        RW_Start("W")
         Rdata = Sendcomm(TxtSysNo1.Text, TxtSysNo2.Text, Modbus_flg, TxtSysNo4.Text, Format(ComType, ""), 3)
         i = 0
         Do While RW_Disp(Rdata) And i <= Max_Count
@@ -213,8 +208,8 @@ Partial Public Class MainDisp
 
     ''' <summary>
     ''' Reads the system data ("000") and then the rows ("001" on) from the unit until it answers
-    ''' NAK, and shows them as a loaded file is shown. BtnCancel1 stops it; a reply that is neither
-    ''' gives a message.
+    ''' NAK, and shows them as a loaded file is shown. BtnCancel1 stops it; any other reply, or a NAK
+    ''' to "000", gives a message.
     ''' </summary>
     Private Sub BtnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnRead.Click
         Dim RbtComm() As RadioButton = {RbtComm1, RbtComm2, RbtComm3, RbtComm4, RbtComm5}
@@ -222,12 +217,7 @@ Partial Public Class MainDisp
         Dim Rdata As String
         Dim i As Integer
 
-        Cancelflg = False
-        WaitBar.Value = 0
-        Comm.PortOpen()
-        Transmission_flg = True                 '通信中
-        DataRW = "R"
-        DataNo = "000"                          'システムデータ
+        RW_Start("R")
         Rdata = Sendcomm("", "", "", "", "", 3)
         i = 0
         ' Reply i answers data number i: "000" the system data, then row i - 1.
@@ -271,6 +261,19 @@ Partial Public Class MainDisp
     End Sub
 
     ''' <summary>
+    ''' Opens the port and holds the page for a write ("W") or read ("R") that starts with the
+    ''' system data, data number "000".
+    ''' </summary>
+    Private Sub RW_Start(ByVal RW As String)
+        Cancelflg = False
+        WaitBar.Value = 0
+        Comm.PortOpen()
+        Transmission_flg = True                 '通信中
+        DataRW = RW
+        DataNo = "000"                          'システムデータ
+    End Sub
+
+    ''' <summary>
     ''' Shows the last frames sent and received and lets the cancel buttons in; True while the
     ''' exchange may go on (not cancelled and the reply is ACK).
     ''' </summary>
@@ -283,7 +286,7 @@ Partial Public Class MainDisp
 
     ''' <summary>
     ''' Both cancel buttons set the same flag. Neither handler clears it, so it reads True until
-    ''' other code resets it.
+    ''' RW_Start clears it at the next write or read.
     ''' </summary>
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
         Cancelflg = True
