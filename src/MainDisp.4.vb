@@ -168,7 +168,7 @@ Partial Public Class MainDisp
         Hedar.Load_flg = False
         VB.FileSystem.FileClose(RecCount2)
 
-        LoadDataDisp()
+        LoadDataDisp(MsgText1)
 
         Exit Sub
 Err_:
@@ -184,11 +184,10 @@ Err_:
     ''' <summary>
     ''' Shows the rows held in the SetClm arrays, 0 to Max_Count, in the grid and opens the pages up
     ''' to the table, as a loaded file is shown. FileLoad1 and BtnRead_Click call it after filling
-    ''' the arrays, ComType and the system data.
+    ''' the arrays, ComType and the system data. MsgText1 is the last field FileLoad1 read.
     ''' </summary>
-    Private Sub LoadDataDisp()
+    Private Sub LoadDataDisp(Optional ByVal MsgText1 As String = Nothing)
 
-        Dim MsgText1 As String = Nothing
         Dim i As Integer
         Dim wData As Integer
         Dim wClm5Data As String
