@@ -26,10 +26,7 @@ Public Class FilesTests
         Dim saved As String = Nothing
         Dim form = Ui.Main()
         Ui.Run(Sub()
-                   form.RbtPara1.Checked = True
-                   form.Btn_Next.PerformClick()
-                   form.RbtComm2.Checked = True
-                   form.Btn_Next.PerformClick()
+                   Ui.ToSystemNumbers(form, 2)
                    form.TxtSysNo1.Text = "1000"
                    form.TxtSysNo2.Text = "100"
                    form.Btn_Next.PerformClick()

@@ -77,10 +77,7 @@ Public Class StartTests
     Public Sub PlcRowsAndModbusChoiceShapeTheTable()
         Dim form = Ui.Main()
         Ui.Run(Sub()
-                   form.RbtPara1.Checked = True
-                   form.Btn_Next.PerformClick()
-                   form.RbtComm1.Checked = True
-                   form.Btn_Next.PerformClick()
+                   Ui.ToSystemNumbers(form, 1)
                    form.TxtSysNo1.Text = "10"
                    form.TxtSysNo2.Text = "100"
                    form.Rdb_2.Checked = True

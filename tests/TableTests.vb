@@ -9,10 +9,7 @@ Public Class TableTests
     Private Function Page4(Optional ByVal system As Integer = 1) As GARVINOR.MainDisp
         Dim form = Ui.Main()
         Ui.Run(Sub()
-                   form.RbtPara1.Checked = True
-                   form.Btn_Next.PerformClick()
-                   CType(form.Controls.Find("RbtComm" & system, True)(0), RadioButton).Checked = True
-                   form.Btn_Next.PerformClick()
+                   Ui.ToSystemNumbers(form, system)
                    form.TxtSysNo1.Text = "1000"
                    form.TxtSysNo2.Text = "100"
                    form.TextBox1.Text = "0"

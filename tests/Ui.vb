@@ -48,6 +48,14 @@ Public Module Ui
         Return form
     End Function
 
+    ''' <summary>Walks a new table (RbtPara1) with system 1 to 5 to the system-number page.</summary>
+    Public Sub ToSystemNumbers(ByVal form As GARVINOR.MainDisp, ByVal system As Integer)
+        form.RbtPara1.Checked = True
+        form.Btn_Next.PerformClick()
+        CType(form.Controls.Find("RbtComm" & system, True)(0), RadioButton).Checked = True
+        form.Btn_Next.PerformClick()
+    End Sub
+
     ''' <summary>Lets the UI thread handle what is queued for it.</summary>
     Public Sub Pump(Optional ByVal milliseconds As Integer = 200)
         Dim until As Date = Now.AddMilliseconds(milliseconds)

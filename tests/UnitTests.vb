@@ -13,9 +13,7 @@ Public Class UnitTests
         Dim form = Ui.Main()
         Ui.Run(Sub()
                    H.Comm.Port = "COM1"
-                   form.Btn_Next.PerformClick()
-                   form.RbtComm2.Checked = True
-                   form.Btn_Next.PerformClick()
+                   Ui.ToSystemNumbers(form, 2)
                    form.TxtSysNo1.Text = "10"
                    form.TxtSysNo2.Text = "20"
                    form.TextBox1.Text = "2"
