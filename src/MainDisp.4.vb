@@ -210,6 +210,7 @@ Err_:
         DataGridViewMake()
 
         ' The grid built by DataGridViewMake must have at least Max_Count + 1 rows.
+        Hedar.Color_Flg = False
         For i = 0 To Hedar.Max_Count
 
             '一覧(0項目名称)'

@@ -39,6 +39,7 @@ Public Class FilesTests
         form = Ui.Main()
         Ui.Run(Sub()
                    form.RbtComm4.Checked = True
+                   GARVINOR.Hedar.Color_Flg = True      ' as a spare-area span left open by an earlier table
                    form.OpenFileDialog1.FileName = csv
                    form.Menu_FileLoad.PerformClick()
                    Assert.Equal({"1000", "100"}, {form.TxtSysNo1.Text, form.TxtSysNo2.Text})
