@@ -81,6 +81,11 @@ Public Module Ui
         t.IsBackground = True
         t.Start()
         ready.WaitOne()
+        ' The loop ends before the test domain unloads, so no thread is aborted inside it.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                            host.BeginInvoke(New MethodInvoker(AddressOf Application.ExitThread))
+                                                            t.Join(5000)
+                                                        End Sub
     End Sub
 
     Private Sub Watch(ByVal sender As Object, ByVal e As EventArgs)
