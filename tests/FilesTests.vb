@@ -1,6 +1,7 @@
 Imports System.IO
 Imports R = GARVINOR.My.Resources.Resources
 
+<Collection("UI")>
 Public Class FilesTests
     Private ReadOnly Backup As String = System.IO.Path.Combine(GARVINOR.My.MyProject.Application.Info.DirectoryPath, "Backup.dat")
 

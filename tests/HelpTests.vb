@@ -1,5 +1,6 @@
 Imports System.IO
 
+<Collection("UI")>
 Public Class HelpTests
     Public Sub New()
         Ui.Reset()

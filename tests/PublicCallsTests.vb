@@ -1,3 +1,4 @@
+<Collection("UI")>
 Public Class PublicCallsTests
     Public Sub New()
         Ui.Reset()

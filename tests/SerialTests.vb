@@ -45,6 +45,7 @@ Public Class SerialLine
     End Sub
 End Class
 
+<Collection("UI")>
 Public Class SerialTests
     Implements IClassFixture(Of SerialLine)
 

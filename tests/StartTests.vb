@@ -1,6 +1,7 @@
 Imports System.IO
 Imports R = GARVINOR.My.Resources.Resources
 
+<Collection("UI")>
 Public Class StartTests
     Public Sub New()
         Ui.Reset()

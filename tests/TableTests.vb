@@ -1,5 +1,6 @@
 Imports R = GARVINOR.My.Resources.Resources
 
+<Collection("UI")>
 Public Class TableTests
     Public Sub New()
         Ui.Reset()

@@ -13,6 +13,7 @@ Public Module Ui
     Public Answer As DialogResult = DialogResult.OK
     Public OnDialog As Action(Of Form)
     Private host As Control
+    Private loopThread As Thread
     Private seen As New List(Of Form)
 
     Public Sub Run(ByVal action As Action)
@@ -81,11 +82,14 @@ Public Module Ui
         t.IsBackground = True
         t.Start()
         ready.WaitOne()
-        ' The loop ends before the test domain unloads, so no thread is aborted inside it.
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
-                                                            host.BeginInvoke(New MethodInvoker(AddressOf Application.ExitThread))
-                                                            t.Join(5000)
-                                                        End Sub
+        loopThread = t
+    End Sub
+
+    ''' <summary>Ends the UI thread's loop; Mono cannot abort it there when the test domain unloads.</summary>
+    Public Sub [Stop]()
+        If host Is Nothing Then Return
+        host.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
+        loopThread.Join(5000)
     End Sub
 
     Private Sub Watch(ByVal sender As Object, ByVal e As EventArgs)
@@ -109,3 +113,17 @@ Public Module Ui
         Next
     End Sub
 End Module
+
+<CollectionDefinition("UI")>
+Public Class UiCollection
+    Implements ICollectionFixture(Of UiThread)
+End Class
+
+''' <summary>Every test class is in the collection "UI", so this ends the UI thread after the last test.</summary>
+Public Class UiThread
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.Stop()
+    End Sub
+End Class

@@ -1,6 +1,7 @@
 Imports H = GARVINOR.Hedar
 Imports R = GARVINOR.My.Resources.Resources
 
+<Collection("UI")>
 Public Class UnitTests
     Implements IClassFixture(Of SerialLine)
 
