@@ -433,7 +433,7 @@ Err_:
         'コンボレックスのイべントを操作する
 
         '機器セルのときだけ
-        If DataGridView1.CurrentCell.ColumnIndex = 2 And Not e.Control Is Nothing Then
+        If DataGridView1.CurrentCell.ColumnIndex = 2 And TypeOf e.Control Is ComboBox Then
 
             'コンボボックスコントロールを取得する
             Dim dataComboBox As ComboBox = CType(e.Control, ComboBox)

@@ -126,6 +126,16 @@ Public Class TableTests
     End Sub
 
     <Fact>
+    Public Sub EditingAUnitNoCellThrowsNothing()
+        Dim form = Page4()
+        AddRow(form, "12")
+        Ui.Run(Sub()
+                   form.DataGridView1.CurrentCell = form.DataGridView1.Rows(0).Cells(2)
+                   Assert.True(form.DataGridView1.BeginEdit(True))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub InsertAddsARowAndRenumbersTheAddresses()
         Dim form = Page4()
         AddRow(form, "12")
