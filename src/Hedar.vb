@@ -15,7 +15,7 @@ Module Hedar
     Public Const CR As Integer = &HD
     Public Const LF As Integer = &HA
 
-    Public Declare Function timeGetTime Lib "winmm.dll" () As Long
+    Public Declare Function timeGetTime Lib "winmm.dll" () As Integer
     ''' <summary>
     ''' Port settings are held as text; CommState records which of them was rejected when the port
     ''' could not be set up.

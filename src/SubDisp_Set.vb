@@ -290,6 +290,7 @@ Public Class SubDisp_Set
                     ' TxtDataNo3 from SetClm3Para, so any channel text meant to stick must be set
                     ' after this line.
                     CmbDataNo1.SelectedIndex = RORW_No
+                    Cmb_Kiki.SelectedIndex = MType_No(InRow)
                     If Modbus_flg = "1" And InRow = 0 Then
                         Cmb_No.SelectedIndex = 1
                     Else

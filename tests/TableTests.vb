@@ -73,6 +73,17 @@ Public Class TableTests
     End Sub
 
     <Fact>
+    Public Sub AddOfTheFirstRowOffersTheTalvilioDefaults()
+        Dim shown As Object() = Nothing
+        Dim form = Page4()
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            shown = {d.Cmb_Kiki.SelectedIndex, d.Cmb_Dataitem.Visible, d.TxtDataNo3.Text}
+                                            d.BtnCancel.PerformClick()
+                                        End Sub)
+        Assert.Equal({0, False, "0"}, shown)
+    End Sub
+
+    <Fact>
     Public Sub AddTakesTheDataAddressOfADeviceItem()
         Dim items As Object() = Nothing
         Dim shown As Boolean
