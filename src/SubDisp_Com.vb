@@ -50,7 +50,8 @@ Public Class SubDisp_Com
         Hedar.Port = CStr((ComboBox1.SelectedItem))
         Hedar.Comm.Port = Hedar.Port                                                                                        '通信ポート
         SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port", Hedar.Port)                                                     'レジストリに保存
-        ' Port_Check is saved as currently held, from the last test or from the registry at load.
+        ' Port_Check is saved as currently held, from the last check of this port or from the
+        ' registry at load.
         SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port_Check", Hedar.Port_Check)                                         'レジストリに保存
         MainDisp.Lbl_Port02.Text = Hedar.Port
         Hedar.Comm.ComMsgCheck = True
@@ -100,6 +101,11 @@ Public Class SubDisp_Com
         If Hedar.Comopenflg = True Then
             Hedar.Comopenflg = False
             Hedar.Comm.PortClose()
+        End If
+        ' Another port has not been checked yet.
+        If Hedar.Port <> CStr((ComboBox1.SelectedItem)) Then
+            Hedar.Port_Check = ""
+            Lbl_Check.Text = ""
         End If
         Hedar.Port = CStr((ComboBox1.SelectedItem))
         Hedar.Comm.Port = Hedar.Port                                                                                        '通信ポート

@@ -420,7 +420,7 @@ Public Class SubDisp_Set
                         End If
                         TxtDataNo5.Text = PLC_Addres1 & Format(PLC_Addres2_No)
                         If ComType = 1 Then
-                            TxtDataNo6.Text = SetClm6Para(InRow - (Max_Count + 1))
+                            TxtDataNo6.Text = SetClm6Para(InRow - 1)
                         End If
                     Else
                         Cmb_Dataitem.Visible = False
@@ -679,13 +679,13 @@ L1:
 
                     For Setflg = InRow To InRow + (Val(.Rows(InRow).Cells(6).Value) - 1)
                         If .Rows(Setflg).Cells(1).Value = "RW" Then
-                            .Rows(InRow).Cells(0).Style.BackColor = Color.White
-                            .Rows(InRow).Cells(1).Style.BackColor = Color.White
-                            .Rows(InRow).Cells(2).Style.BackColor = Color.White
-                            .Rows(InRow).Cells(3).Style.BackColor = Color.White
-                            .Rows(InRow).Cells(4).Style.BackColor = Color.White
-                            .Rows(InRow).Cells(5).Style.BackColor = Color.White
-                            .Rows(InRow).Cells(6).Style.BackColor = Color.White
+                            .Rows(Setflg).Cells(0).Style.BackColor = Color.White
+                            .Rows(Setflg).Cells(1).Style.BackColor = Color.White
+                            .Rows(Setflg).Cells(2).Style.BackColor = Color.White
+                            .Rows(Setflg).Cells(3).Style.BackColor = Color.White
+                            .Rows(Setflg).Cells(4).Style.BackColor = Color.White
+                            .Rows(Setflg).Cells(5).Style.BackColor = Color.White
+                            .Rows(Setflg).Cells(6).Style.BackColor = Color.White
                         ElseIf .Rows(Setflg).Cells(1).Value = "RO" Then
                             .Rows(Setflg).Cells(0).Style.BackColor = Color.LightGray
                             .Rows(Setflg).Cells(1).Style.BackColor = Color.LightGray
@@ -697,6 +697,7 @@ L1:
                         ElseIf .Rows(Setflg).Cells(1).Value = "--" Then
                             .Rows(Setflg).Cells(0).Value = vbNullString
                             .Rows(Setflg).Cells(1).Value = vbNullString
+                            .Rows(Setflg).Cells(2).Value = vbNullString
                             .Rows(Setflg).Cells(3).Value = vbNullString
                             .Rows(Setflg).Cells(4).Value = vbNullString
                             .Rows(Setflg).Cells(5).Value = vbNullString
@@ -1240,23 +1241,23 @@ L1:
                         Else
 
                             ' Growing a block inside a filled table: Max_Count rises by the added
-                            ' rows, and row state from InRow on is copied down by the new count.
-                            ' Grid rows are inserted inside the table or appended beyond
-                            ' Max_Count.
+                            ' rows, and the row state after the block is moved down by them, from
+                            ' the last row backwards. Grid rows are inserted at the block's end or
+                            ' appended beyond Max_Count.
                             Max_Count = Max_Count + gxw
 
-                            i = Val(TxtDataNo6.Text)
+                            i = gxw
                             i2 = InRow + LastNo + gxw
 
-                            For Cnt = InRow To InRow + LastNo - 1
-                                SetClm1Para(Cnt + i) = SetClm6Para(Cnt)
-                                SetClm2Para(Cnt + i) = SetClm6Para(Cnt)
-                                SetClm2Paras(Cnt + i) = SetClm6Para(Cnt)
-                                SetClm3Para(Cnt + i) = SetClm6Para(Cnt)
-                                SetClm4Para(Cnt + i) = SetClm6Para(Cnt)
-                                SetClm4Paras(Cnt + i) = SetClm6Para(Cnt)
-                                SetClm45Para(Cnt + i) = SetClm6Para(Cnt)
-                                SetClm5Para(Cnt + i) = SetClm6Para(Cnt)
+                            For Cnt = Max_Count - gxw To InRow + LastNo Step -1
+                                SetClm1Para(Cnt + i) = SetClm1Para(Cnt)
+                                SetClm2Para(Cnt + i) = SetClm2Para(Cnt)
+                                SetClm2Paras(Cnt + i) = SetClm2Paras(Cnt)
+                                SetClm3Para(Cnt + i) = SetClm3Para(Cnt)
+                                SetClm4Para(Cnt + i) = SetClm4Para(Cnt)
+                                SetClm4Paras(Cnt + i) = SetClm4Paras(Cnt)
+                                SetClm45Para(Cnt + i) = SetClm45Para(Cnt)
+                                SetClm5Para(Cnt + i) = SetClm5Para(Cnt)
                                 SetClm6Para(Cnt + i) = SetClm6Para(Cnt)
                                 SetClm6Para(Cnt) = TxtDataNo6.Text
                                 MRORW_No(Cnt + i) = MRORW_No(Cnt)
@@ -1274,10 +1275,10 @@ L1:
 
                             i = Cnt + gxw
                             For Cnt = i To 499
-                                SetClm6Para(Cnt) = SetClm6Para_old(Cnt)
+                                SetClm6Para(Cnt) = SetClm6Para_old(Cnt - gxw)
                             Next
 
-                            For Cnt = InRow + gxw To i2 - 1
+                            For Cnt = InRow + LastNo To i2 - 1
                                 If Cnt > Max_Count Then
                                     MainDisp.DataGridView1.Rows.Add()
                                 Else
@@ -1285,10 +1286,12 @@ L1:
                                 End If
                             Next
 
-                            ' The grid is kept to 500 rows: the row at index 500 is removed and
-                            ' Max_Count is capped at 499.
+                            ' The grid is kept to 500 rows: the rows from index 500 on are removed
+                            ' and Max_Count is capped at 499.
                             If Max_Count > 499 Then
-                                MainDisp.DataGridView1.Rows.RemoveAt(500)
+                                For Cnt = Max_Count To 500 Step -1
+                                    MainDisp.DataGridView1.Rows.RemoveAt(Cnt)
+                                Next
                                 Max_Count = 499
                             End If
                             For Cnt = 0 To Max_Count
@@ -1452,7 +1455,7 @@ L1:
                 Next
                 ' Rows after the block get addresses renumbered from TxtSysNo2 plus the row index,
                 ' so base 100 gives row 20 the address "120".
-                If i < Max_Count Then
+                If i <= Max_Count Then
                     For i = i To Max_Count
                         gxw = Val(MainDisp.TxtSysNo2.Text) + (i)
                         SetClm5Para(i) = Format(gxw)
@@ -1512,9 +1515,9 @@ L1:
         Kiki_SubNo = Cmb_SubNo.SelectedIndex
         MKiki_SubNo(InRow) = Cmb_SubNo.SelectedIndex
         If ComType = 1 Then
-            ' i is one past the last row written, so this keeps the address of the block's last
-            ' row. With count 1, that is row InRow itself.
-            PLC_Addres_Old = SetClm5Para(i - 1)
+            ' ComboNo is the block's last row, so this keeps its address. With count 1, that is
+            ' row InRow itself.
+            PLC_Addres_Old = SetClm5Para(ComboNo)
         Else
             If ComType = 3 Or ComType = 4 Then
                 TxtDataNo5.Text = vbNullString

@@ -137,6 +137,30 @@ Public Class TableTests
     End Sub
 
     <Fact>
+    Public Sub ChangeGrowingABlockMovesTheRowsAfterIt()
+        Dim form = Page4(2)
+        AddRow(form, "12")
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.TxtDataNo6.Text = "2"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.TxtDataNo2.Text = "0014"
+                                            d.TxtDataNo3.Text = "14"
+                                            d.TxtDataNo6.Text = "1"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Ui.Run(Sub() SelectRow(form, 1))
+        Dialog(form.ToolStripMenuItem2, Sub(d)
+                                            d.TxtDataNo6.Text = "3"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Assert.Equal({"100|RW|00|00|0012|12|1", "101|RW|00|00|0012|12|3", "102||||||", "103||||||", "104|RW|00|00|0014|14|1"}, Rows(form))
+        Assert.Equal({"RW", "0014", "1"}, {GARVINOR.Hedar.SetClm1Para(4), GARVINOR.Hedar.SetClm2Para(4), GARVINOR.Hedar.SetClm6Para(4)})
+        Assert.Equal("103", GARVINOR.Hedar.PLC_Addres_Old)
+    End Sub
+
+    <Fact>
     Public Sub EditingAUnitNoCellThrowsNothing()
         Dim form = Page4()
         AddRow(form, "12")
