@@ -168,7 +168,7 @@ Partial Public Class MainDisp
         Hedar.Load_flg = False
         VB.FileSystem.FileClose(RecCount2)
 
-        LoadDataDisp(MsgText1)
+        LoadDataDisp()
 
         Exit Sub
 Err_:
@@ -184,10 +184,11 @@ Err_:
     ''' <summary>
     ''' Shows the rows held in the SetClm arrays, 0 to Max_Count, in the grid and opens the pages up
     ''' to the table, as a loaded file is shown. FileLoad1 and BtnRead_Click call it after filling
-    ''' the arrays, ComType and the system data. MsgText1 is the last field FileLoad1 read.
+    ''' the arrays, ComType and the system data.
     ''' </summary>
-    Private Sub LoadDataDisp(Optional ByVal MsgText1 As String = Nothing)
+    Private Sub LoadDataDisp()
 
+        Dim MsgText1 As String = Nothing
         Dim i As Integer
         Dim wData As Integer
         Dim wClm5Data As String
@@ -276,11 +277,11 @@ Err_:
 
             '一覧(2機器)'
             Me.DataGridView1.Rows(i).Cells(2).Value = Hedar.SetClm4Para(i)
-            Hedar.MKiki_No(i) = Val(MsgText1)
+            Hedar.MKiki_No(i) = Val(Hedar.SetClm4Para(i))
 
             '一覧(3機器サブ)'
             Me.DataGridView1.Rows(i).Cells(3).Value = Hedar.SetClm45Para(i)
-            Hedar.MKiki_SubNo(i) = Val(MsgText1)
+            Hedar.MKiki_SubNo(i) = Val(Hedar.SetClm45Para(i))
             '一覧(4機器アドレス)'
             Me.DataGridView1.Rows(i).Cells(4).Value = Hedar.SetClm2Para(i)
             ' The first four characters of the address are read as hex and made zero-based. For
