@@ -67,16 +67,20 @@ Public Class FilesTests
 
     <Fact>
     Public Sub ResumeLoadsBackupIntoTheTable()
-        File.WriteAllText(Backup, "t,1" & vbCrLf & "d,x" & vbCrLf & "n1,1200" & vbCrLf & "n2,200" & vbCrLf & "m,0" & vbCrLf & "dev," & vbCrLf & "c,0" & vbCrLf & vbCrLf &
-                          "No.,a,b,c,d,e,f,g,h" & vbCrLf & "1,200,RW,07,03,0001,3,,0" & vbCrLf & "2,201,RO,12,200,0002,5,,0" & vbCrLf)
+        File.WriteAllText(Backup, "t,1" & vbCrLf & "d,x" & vbCrLf & "n1,1200" & vbCrLf & "n2,200" & vbCrLf & "m,0" & vbCrLf & "dev," & vbCrLf & "c,1" & vbCrLf & vbCrLf &
+                          "No.,a,b,c,d,e,f,g,h" & vbCrLf & "1,200,RW,07,03,0001,3,,0" & vbCrLf & "2,201,RO,12,200,0002,5,3,0" & vbCrLf)
         Dim form = Ui.Main()
         Ui.Run(Sub()
                    form.RbtPara2.Checked = True
                    form.Btn_Next.PerformClick()
                    Assert.Equal(3, form.TabControl1.SelectedIndex)
                    Assert.Equal("1200", form.TxtSysNo1.Text)
-                   Assert.Equal("200|RW|07|03|0001|3" & vbLf & "201|RO|12|200|0002|0", Table(form))
+                   Assert.Equal("200|RW|07|03|0001|3|" & vbLf & "201|RO|12|200|0002|0|3", Table(form))
                    Assert.Equal({7, 12, 3, 200}, {GARVINOR.Hedar.MKiki_No(0), GARVINOR.Hedar.MKiki_No(1), GARVINOR.Hedar.MKiki_SubNo(0), GARVINOR.Hedar.MKiki_SubNo(1)})
+                   ' The last row's spare-area span runs past the table; loading the file again shows it the same.
+                   form.OpenFileDialog1.FileName = Backup
+                   form.Menu_FileLoad.PerformClick()
+                   Assert.Equal("200|RW|07|03|0001|3|" & vbLf & "201|RO|12|200|0002|0|3", Table(form))
                End Sub)
         Assert.Empty(Ui.Messages)
     End Sub
