@@ -426,8 +426,8 @@ Err_:
     End Sub
 
     ''' <summary>
-    ''' Only the column-2 editor gets the selection handler, so edits in other columns do not start
-    ''' the row cascade.
+    ''' Only the column-2 editor gets the selection handler, once, so edits in other columns do not
+    ''' start the row cascade. The grid reuses one editing control for its combo columns.
     ''' </summary>
     Private Sub DataGridView1_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles DataGridView1.EditingControlShowing
 
@@ -440,8 +440,11 @@ Err_:
             Dim dataComboBox As ComboBox = CType(e.Control, ComboBox)
 
             'SelectedIndexChangedイベントにハンドラを追加する
+            RemoveHandler dataComboBox.SelectedIndexChanged, AddressOf dataGridViewComboBox_SelectedIndexChanged
             AddHandler dataComboBox.SelectedIndexChanged, AddressOf dataGridViewComboBox_SelectedIndexChanged
 
+        ElseIf TypeOf e.Control Is ComboBox Then
+            RemoveHandler CType(e.Control, ComboBox).SelectedIndexChanged, AddressOf dataGridViewComboBox_SelectedIndexChanged
         End If
 
     End Sub
@@ -552,9 +555,9 @@ Err_:
         Next
         ' A number in column 1 of the edited row sets a span that is forced to the new value
         ' whatever its current level. For example, 3 covers the edited row and the two below on
-        ' ASimate, but only the two below on other types.
+        ' ASimate, but only the two below on other types. Other text, such as "RW", sets none.
         If Me.DataGridView1.Rows(Hedar.RowNo).Cells(1).Value <> Nothing Then
-            Iti = Me.DataGridView1.Rows(Hedar.RowNo).Cells(1).Value
+            Iti = Val(Me.DataGridView1.Rows(Hedar.RowNo).Cells(1).Value)
 
             '現在の行より下にデータがある場合
             For i1 = SKENSAKU To Iti - 1
@@ -621,7 +624,7 @@ Err_:
     ''' </summary>
     Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DataGridView1.MouseDown
 
-        Dim SubForm As New SubDisp_Set
+        Dim SubForm As SubDisp_Set
 
         Dim HitTest As DataGridView.HitTestInfo
 
@@ -667,7 +670,9 @@ Err_:
             Else
 
                 ARD = 1
+                SubForm = New SubDisp_Set
                 SubForm.ShowDialog()
+                SubForm.Dispose()
 
             End If
 
