@@ -13,8 +13,8 @@ Partial Public Class MainDisp
     ''' <remarks></remarks>
     Private Sub MainDisp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Any runtime error in this handler jumps to Err_Renamed, which resumes at the statement
-        ' after the failing one. A failed step is skipped silently and loading continues.
+        ' Any runtime error in this handler jumps to Err_Renamed, which shows it and resumes at the
+        ' statement after the failing one. A failed step is skipped and loading continues.
         On Error GoTo Err_Renamed
 
         '初期値
@@ -195,7 +195,8 @@ Partial Public Class MainDisp
         ' This keeps the normal path from falling into the error handler.
         Exit Sub
 Err_Renamed:
-        ' Execution continues after the statement that raised the error.
+        ' The error is shown, and execution continues after the statement that raised it.
+        MsgBox(Err.Description, MsgBoxStyle.Critical, My.Resources.msg048)
         Resume Next
 
     End Sub
