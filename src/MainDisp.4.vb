@@ -168,7 +168,7 @@ Partial Public Class MainDisp
         Hedar.Load_flg = False
         VB.FileSystem.FileClose(RecCount2)
 
-        LoadDataDisp(MsgText1)
+        LoadDataDisp()
 
         Exit Sub
 Err_:
@@ -184,10 +184,11 @@ Err_:
     ''' <summary>
     ''' Shows the rows held in the SetClm arrays, 0 to Max_Count, in the grid and opens the pages up
     ''' to the table, as a loaded file is shown. FileLoad1 and BtnRead_Click call it after filling
-    ''' the arrays, ComType and the system data. MsgText1 is the last field FileLoad1 read.
+    ''' the arrays, ComType and the system data.
     ''' </summary>
-    Private Sub LoadDataDisp(Optional ByVal MsgText1 As String = Nothing)
+    Private Sub LoadDataDisp()
 
+        Dim MsgText1 As String = Nothing
         Dim i As Integer
         Dim wData As Integer
         Dim wClm5Data As String
@@ -276,11 +277,11 @@ Err_:
 
             '一覧(2機器)'
             Me.DataGridView1.Rows(i).Cells(2).Value = Hedar.SetClm4Para(i)
-            Hedar.MKiki_No(i) = Val(MsgText1)
+            Hedar.MKiki_No(i) = Val(Hedar.SetClm4Para(i))
 
             '一覧(3機器サブ)'
             Me.DataGridView1.Rows(i).Cells(3).Value = Hedar.SetClm45Para(i)
-            Hedar.MKiki_SubNo(i) = Val(MsgText1)
+            Hedar.MKiki_SubNo(i) = Val(Hedar.SetClm45Para(i))
             '一覧(4機器アドレス)'
             Me.DataGridView1.Rows(i).Cells(4).Value = Hedar.SetClm2Para(i)
             ' The first four characters of the address are read as hex and made zero-based. For
@@ -425,8 +426,8 @@ Err_:
     End Sub
 
     ''' <summary>
-    ''' Only the column-2 editor gets the selection handler, so edits in other columns do not start
-    ''' the row cascade.
+    ''' Only the column-2 editor gets the selection handler, once, so edits in other columns do not
+    ''' start the row cascade. The grid reuses one editing control for its combo columns.
     ''' </summary>
     Private Sub DataGridView1_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles DataGridView1.EditingControlShowing
 
@@ -439,8 +440,11 @@ Err_:
             Dim dataComboBox As ComboBox = CType(e.Control, ComboBox)
 
             'SelectedIndexChangedイベントにハンドラを追加する
+            RemoveHandler dataComboBox.SelectedIndexChanged, AddressOf dataGridViewComboBox_SelectedIndexChanged
             AddHandler dataComboBox.SelectedIndexChanged, AddressOf dataGridViewComboBox_SelectedIndexChanged
 
+        ElseIf TypeOf e.Control Is ComboBox Then
+            RemoveHandler CType(e.Control, ComboBox).SelectedIndexChanged, AddressOf dataGridViewComboBox_SelectedIndexChanged
         End If
 
     End Sub
@@ -551,9 +555,9 @@ Err_:
         Next
         ' A number in column 1 of the edited row sets a span that is forced to the new value
         ' whatever its current level. For example, 3 covers the edited row and the two below on
-        ' ASimate, but only the two below on other types.
+        ' ASimate, but only the two below on other types. Other text, such as "RW", sets none.
         If Me.DataGridView1.Rows(Hedar.RowNo).Cells(1).Value <> Nothing Then
-            Iti = Me.DataGridView1.Rows(Hedar.RowNo).Cells(1).Value
+            Iti = Val(Me.DataGridView1.Rows(Hedar.RowNo).Cells(1).Value)
 
             '現在の行より下にデータがある場合
             For i1 = SKENSAKU To Iti - 1
@@ -620,7 +624,7 @@ Err_:
     ''' </summary>
     Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DataGridView1.MouseDown
 
-        Dim SubForm As New SubDisp_Set
+        Dim SubForm As SubDisp_Set
 
         Dim HitTest As DataGridView.HitTestInfo
 
@@ -666,7 +670,9 @@ Err_:
             Else
 
                 ARD = 1
+                SubForm = New SubDisp_Set
                 SubForm.ShowDialog()
+                SubForm.Dispose()
 
             End If
 
