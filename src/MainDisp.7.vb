@@ -310,9 +310,10 @@ Partial Public Class MainDisp
          'Interlock Line 単位削除
          If Hedar.StartNo <> Hedar.EndNo Then
             ExRows = False
-            ' For a multi-row selection, the selected span is widened by the Val(SetClm6Para)
-            ' count. StartNo 2, EndNo 4 and "3" give SelectClm 6 and a new EndNo of 7.
-            Hedar.SelectClm = Hedar.EndNo + 1 - Hedar.StartNo + Val(Hedar.SetClm6Para(Hedar.InRow))
+            ' For a multi-row selection, the span runs on to the end of the last selected row's
+            ' block of Val(SetClm6Para) rows. StartNo 2, EndNo 4 and "3" give SelectClm 5 and a
+            ' new EndNo of 6.
+            Hedar.SelectClm = Hedar.EndNo - Hedar.StartNo + Val(Hedar.SetClm6Para(Hedar.InRow))
             Hedar.EndNo = Hedar.StartNo + (Hedar.SelectClm - 1)
 
          Else
