@@ -344,8 +344,7 @@ Partial Public Class MainDisp
 
          If Hedar.InRow <> Hedar.Max_Count Then
             For addres_cnt = Hedar.InRow + 1 To Hedar.Max_Count
-               ' A single-row delete shifts later entries up SelectClm slots. A multi-row delete
-               ' shifts them SelectClm + 1 slots.
+               ' Either delete shifts later entries up SelectClm slots, the number of rows removed.
                If ExRows = True Then
                   Hedar.SetClm5Para(addres_cnt - Hedar.SelectClm) = Hedar.SetClm5Para(addres_cnt)
                   If Hedar.SetClm1Para(addres_cnt) = Nothing Or Hedar.SetClm1Para(addres_cnt) = "--" Then
@@ -378,35 +377,35 @@ Partial Public Class MainDisp
                   Hedar.Talvilio_flg(addres_cnt - Hedar.SelectClm) = Hedar.Talvilio_flg(addres_cnt)
 
                Else
-                  Hedar.SetClm5Para(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm5Para(addres_cnt)
+                  Hedar.SetClm5Para(addres_cnt - Hedar.SelectClm) = Hedar.SetClm5Para(addres_cnt)
                   If Hedar.SetClm1Para(addres_cnt) = Nothing Or Hedar.SetClm1Para(addres_cnt) = "--" Then
-                     Hedar.SetClm1Para(addres_cnt - (Hedar.SelectClm + 1)) = Nothing
-                     Hedar.SetClm2Paras(addres_cnt - (Hedar.SelectClm + 1)) = Nothing
-                     Hedar.SetClm2Para(addres_cnt - (Hedar.SelectClm + 1)) = Nothing
-                     Hedar.SetClm3Para(addres_cnt - (Hedar.SelectClm + 1)) = Nothing
-                     Hedar.SetClm4Paras(addres_cnt - (Hedar.SelectClm + 1)) = Nothing
-                     Hedar.SetClm4Para(addres_cnt - (Hedar.SelectClm + 1)) = Nothing
-                     Hedar.SetClm45Para(addres_cnt - (Hedar.SelectClm + 1)) = Nothing
-                     Hedar.SetClm6Para(addres_cnt - (Hedar.SelectClm + 1)) = Nothing
+                     Hedar.SetClm1Para(addres_cnt - Hedar.SelectClm) = Nothing
+                     Hedar.SetClm2Paras(addres_cnt - Hedar.SelectClm) = Nothing
+                     Hedar.SetClm2Para(addres_cnt - Hedar.SelectClm) = Nothing
+                     Hedar.SetClm3Para(addres_cnt - Hedar.SelectClm) = Nothing
+                     Hedar.SetClm4Paras(addres_cnt - Hedar.SelectClm) = Nothing
+                     Hedar.SetClm4Para(addres_cnt - Hedar.SelectClm) = Nothing
+                     Hedar.SetClm45Para(addres_cnt - Hedar.SelectClm) = Nothing
+                     Hedar.SetClm6Para(addres_cnt - Hedar.SelectClm) = Nothing
 
                   Else
-                     Hedar.SetClm1Para(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm1Para(addres_cnt)
-                     Hedar.SetClm2Paras(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm2Paras(addres_cnt)
-                     Hedar.SetClm2Para(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm2Para(addres_cnt)
-                     Hedar.SetClm3Para(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm3Para(addres_cnt)
-                     Hedar.SetClm4Paras(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm4Paras(addres_cnt)
-                     Hedar.SetClm4Para(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm4Para(addres_cnt)
-                     Hedar.SetClm45Para(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm45Para(addres_cnt)
-                     Hedar.SetClm6Para(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.SetClm6Para(addres_cnt)
+                     Hedar.SetClm1Para(addres_cnt - Hedar.SelectClm) = Hedar.SetClm1Para(addres_cnt)
+                     Hedar.SetClm2Paras(addres_cnt - Hedar.SelectClm) = Hedar.SetClm2Paras(addres_cnt)
+                     Hedar.SetClm2Para(addres_cnt - Hedar.SelectClm) = Hedar.SetClm2Para(addres_cnt)
+                     Hedar.SetClm3Para(addres_cnt - Hedar.SelectClm) = Hedar.SetClm3Para(addres_cnt)
+                     Hedar.SetClm4Paras(addres_cnt - Hedar.SelectClm) = Hedar.SetClm4Paras(addres_cnt)
+                     Hedar.SetClm4Para(addres_cnt - Hedar.SelectClm) = Hedar.SetClm4Para(addres_cnt)
+                     Hedar.SetClm45Para(addres_cnt - Hedar.SelectClm) = Hedar.SetClm45Para(addres_cnt)
+                     Hedar.SetClm6Para(addres_cnt - Hedar.SelectClm) = Hedar.SetClm6Para(addres_cnt)
                   End If
 
                   'FY2019-B-1-VenusI/O定数PLC番地自動設定
-                  Hedar.MRORW_No(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.MRORW_No(addres_cnt)
-                  Hedar.MType_No(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.MType_No(addres_cnt)
-                  Hedar.MKiki_No(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.MKiki_No(addres_cnt)
-                  Hedar.MKiki_SubNo(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.MKiki_SubNo(addres_cnt)
-                  Hedar.MDataItem_No(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.MDataItem_No(addres_cnt)
-                  Hedar.Talvilio_flg(addres_cnt - (Hedar.SelectClm + 1)) = Hedar.Talvilio_flg(addres_cnt)
+                  Hedar.MRORW_No(addres_cnt - Hedar.SelectClm) = Hedar.MRORW_No(addres_cnt)
+                  Hedar.MType_No(addres_cnt - Hedar.SelectClm) = Hedar.MType_No(addres_cnt)
+                  Hedar.MKiki_No(addres_cnt - Hedar.SelectClm) = Hedar.MKiki_No(addres_cnt)
+                  Hedar.MKiki_SubNo(addres_cnt - Hedar.SelectClm) = Hedar.MKiki_SubNo(addres_cnt)
+                  Hedar.MDataItem_No(addres_cnt - Hedar.SelectClm) = Hedar.MDataItem_No(addres_cnt)
+                  Hedar.Talvilio_flg(addres_cnt - Hedar.SelectClm) = Hedar.Talvilio_flg(addres_cnt)
 
                End If
 

@@ -165,6 +165,26 @@ Public Class TableTests
     End Sub
 
     <Fact>
+    Public Sub CutOfRowsOnSystem2TakesTheLastRowsBlockAndKeepsTheRest()
+        Dim form = Page4(2)
+        AddRow(form, "12")
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.TxtDataNo6.Text = "2"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        AddRow(form, "14")
+        AddRow(form, "15")
+        Ui.Answer = DialogResult.Yes
+        Ui.Run(Sub()
+                   SelectRow(form, 1, 3)
+                   form.ToolStripMenuItem4.PerformClick()
+               End Sub)
+        Assert.Equal({"100|RW|00|00|0012|12|1", "105|RW|00|00|0015|15|2", "106||||||"}, Rows(form))
+        Assert.Equal({"0012", "0015", "0015"}, GARVINOR.Hedar.SetClm2Para.Take(3))
+        Assert.Equal(2, GARVINOR.Hedar.Max_Count)
+    End Sub
+
+    <Fact>
     Public Sub CopyAndPasteARow()
         Dim form = Page4()
         AddRow(form, "12")
