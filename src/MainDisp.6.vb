@@ -301,9 +301,10 @@ Partial Public Class MainDisp
             Next i
 
             'ΰΡζέ
-            For j = 0 To Max_Count
-                ' Take a second snapshot after the block copy. The tail shift below reads only
-                ' from it, so rows moved earlier in the loop are not read again.
+            For j = i To Max_Count
+                ' Take a second snapshot of the rows from i on, which the block copy left alone.
+                ' The rows before i keep the first snapshot, taken before the block copy
+                ' overwrote the rows after the block, so the tail shift below reads them intact.
                 SetClm1Para_old(j) = SetClm1Para(j)
                 SetClm2Para_old(j) = SetClm2Para(j)
                 SetClm2Paras_old(j) = SetClm2Paras(j)
@@ -316,7 +317,7 @@ Partial Public Class MainDisp
             Next j
 
             '_΄²Έ°έόγΚ±άή΄Μ²έ
-            If (i < Max_Count) Then
+            If (i <= Max_Count) Then
                 ' Each remaining row takes the snapshot row tmpcnt places earlier. Only rows past
                 ' Maxold_Count, the old end of the table, are repainted.
                 For j = i To Max_Count

@@ -28,12 +28,13 @@ Public Class TableTests
         Ui.Pump(100)
     End Sub
 
-    ''' <summary>Adds a Talvilio row with data address "00" &amp; channel.</summary>
-    Private Sub AddRow(ByVal form As GARVINOR.MainDisp, ByVal channel As String)
+    ''' <summary>Adds a Talvilio row with data address "00" &amp; channel, and the given count if any.</summary>
+    Private Sub AddRow(ByVal form As GARVINOR.MainDisp, ByVal channel As String, Optional ByVal count As String = Nothing)
         Dialog(form.ToolStripMenuItem1, Sub(d)
                                             d.Cmb_Kiki.SelectedIndex = 0
                                             d.TxtDataNo2.Text = "00" & channel
                                             d.TxtDataNo3.Text = channel
+                                            If count IsNot Nothing Then d.TxtDataNo6.Text = count
                                             d.BtnSet.PerformClick()
                                         End Sub)
     End Sub
@@ -150,6 +151,20 @@ Public Class TableTests
     End Sub
 
     <Fact>
+    Public Sub InsertOfABlockOnSystem2KeepsTheRowAfterIt()
+        Dim form = Page4(2)
+        AddRow(form, "12", "2")
+        AddRow(form, "14", "1")
+        Ui.Answer = DialogResult.Yes
+        Ui.Run(Sub()
+                   SelectRow(form, 0)
+                   form.ToolStripMenuItem3.PerformClick()
+               End Sub)
+        Assert.Equal({"0012", "0012", "0012", "0012", "0014"}, GARVINOR.Hedar.SetClm2Para.Take(5))
+        Assert.Equal(4, GARVINOR.Hedar.Max_Count)
+    End Sub
+
+    <Fact>
     Public Sub CutRemovesTheSelectedRow()
         Dim form = Page4()
         AddRow(form, "12")
@@ -168,10 +183,7 @@ Public Class TableTests
     Public Sub CutOfRowsOnSystem2TakesTheLastRowsBlockAndKeepsTheRest()
         Dim form = Page4(2)
         AddRow(form, "12")
-        Dialog(form.ToolStripMenuItem1, Sub(d)
-                                            d.TxtDataNo6.Text = "2"
-                                            d.BtnSet.PerformClick()
-                                        End Sub)
+        AddRow(form, "13", "2")
         AddRow(form, "14")
         AddRow(form, "15")
         Ui.Answer = DialogResult.Yes
