@@ -51,9 +51,10 @@ Partial Public Class MainDisp
                     MsgBox(My.Resources.msg073, MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
-                ' The whole block of SetClm6Para(InRow) rows must fit. For example, Max_Count 490
-                ' plus a count of "10" gives 500, which is rejected.
-                If ((Max_Count + (Val(SetClm6Para(InRow)))) > 499) Then
+                ' The whole block of SetClm6Para(InRow) rows must fit, an empty count past row 0
+                ' being the previous row's, as taken below. For example, Max_Count 490 plus a
+                ' count of "10" gives 500, which is rejected.
+                If ((Max_Count + (Val(If(InRow > 0 AndAlso SetClm6Para(InRow) = vbNullString, SetClm6Para(InRow - 1), SetClm6Para(InRow))))) > 499) Then
                     MsgBox(My.Resources.msg073, MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
