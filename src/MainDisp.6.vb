@@ -51,9 +51,10 @@ Partial Public Class MainDisp
                     MsgBox(My.Resources.msg073, MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
-                ' The whole block of SetClm6Para(InRow) rows must fit. For example, Max_Count 490
-                ' plus a count of "10" gives 500, which is rejected.
-                If ((Max_Count + (Val(SetClm6Para(InRow)))) > 499) Then
+                ' The whole block of SetClm6Para(InRow) rows must fit, an empty count past row 0
+                ' being the previous row's, as taken below. For example, Max_Count 490 plus a
+                ' count of "10" gives 500, which is rejected.
+                If ((Max_Count + (Val(If(InRow > 0 AndAlso SetClm6Para(InRow) = vbNullString, SetClm6Para(InRow - 1), SetClm6Para(InRow))))) > 499) Then
                     MsgBox(My.Resources.msg073, MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
@@ -301,9 +302,10 @@ Partial Public Class MainDisp
             Next i
 
             'ΰΡζέ
-            For j = 0 To Max_Count
-                ' Take a second snapshot after the block copy. The tail shift below reads only
-                ' from it, so rows moved earlier in the loop are not read again.
+            For j = i To Max_Count
+                ' Take a second snapshot of the rows from i on, which the block copy left alone.
+                ' The rows before i keep the first snapshot, taken before the block copy
+                ' overwrote the rows after the block, so the tail shift below reads them intact.
                 SetClm1Para_old(j) = SetClm1Para(j)
                 SetClm2Para_old(j) = SetClm2Para(j)
                 SetClm2Paras_old(j) = SetClm2Paras(j)
@@ -316,7 +318,7 @@ Partial Public Class MainDisp
             Next j
 
             '_΄²Έ°έόγΚ±άή΄Μ²έ
-            If (i < Max_Count) Then
+            If (i <= Max_Count) Then
                 ' Each remaining row takes the snapshot row tmpcnt places earlier. Only rows past
                 ' Maxold_Count, the old end of the table, are repainted.
                 For j = i To Max_Count

@@ -28,12 +28,13 @@ Public Class TableTests
         Ui.Pump(100)
     End Sub
 
-    ''' <summary>Adds a Talvilio row with data address "00" &amp; channel.</summary>
-    Private Sub AddRow(ByVal form As GARVINOR.MainDisp, ByVal channel As String)
+    ''' <summary>Adds a Talvilio row with data address "00" &amp; channel, and the given count if any.</summary>
+    Private Sub AddRow(ByVal form As GARVINOR.MainDisp, ByVal channel As String, Optional ByVal count As String = Nothing)
         Dialog(form.ToolStripMenuItem1, Sub(d)
                                             d.Cmb_Kiki.SelectedIndex = 0
                                             d.TxtDataNo2.Text = "00" & channel
                                             d.TxtDataNo3.Text = channel
+                                            If count IsNot Nothing Then d.TxtDataNo6.Text = count
                                             d.BtnSet.PerformClick()
                                         End Sub)
     End Sub
@@ -185,6 +186,20 @@ Public Class TableTests
     End Sub
 
     <Fact>
+    Public Sub InsertOfABlockOnSystem2KeepsTheRowAfterIt()
+        Dim form = Page4(2)
+        AddRow(form, "12", "2")
+        AddRow(form, "14", "1")
+        Ui.Answer = DialogResult.Yes
+        Ui.Run(Sub()
+                   SelectRow(form, 0)
+                   form.ToolStripMenuItem3.PerformClick()
+               End Sub)
+        Assert.Equal({"0012", "0012", "0012", "0012", "0014"}, GARVINOR.Hedar.SetClm2Para.Take(5))
+        Assert.Equal(4, GARVINOR.Hedar.Max_Count)
+    End Sub
+
+    <Fact>
     Public Sub CutRemovesTheSelectedRow()
         Dim form = Page4()
         AddRow(form, "12")
@@ -197,6 +212,23 @@ Public Class TableTests
                End Sub)
         Assert.Equal({"100|RW|00|00|0012|12", "102|RW|00|00|0014|14"}, Rows(form))
         Assert.Equal(1, GARVINOR.Hedar.Max_Count)
+    End Sub
+
+    <Fact>
+    Public Sub CutOfRowsOnSystem2TakesTheLastRowsBlockAndKeepsTheRest()
+        Dim form = Page4(2)
+        AddRow(form, "12")
+        AddRow(form, "13", "2")
+        AddRow(form, "14")
+        AddRow(form, "15")
+        Ui.Answer = DialogResult.Yes
+        Ui.Run(Sub()
+                   SelectRow(form, 1, 3)
+                   form.ToolStripMenuItem4.PerformClick()
+               End Sub)
+        Assert.Equal({"100|RW|00|00|0012|12|1", "105|RW|00|00|0015|15|2", "106||||||"}, Rows(form))
+        Assert.Equal({"0012", "0015", "0015"}, GARVINOR.Hedar.SetClm2Para.Take(3))
+        Assert.Equal(2, GARVINOR.Hedar.Max_Count)
     End Sub
 
     <Fact>
