@@ -52,9 +52,9 @@ Partial Public Class MainDisp
             Hedar.Paste_SelectClm = Hedar.Paste_EndNo - Hedar.Paste_StartNo + 1
             ' Val returns a Double and assigning it to a Short rounds it, so this is the number of
             ' groups of the size held in column 6 of row StartNo. For example, 12 selected rows
-            ' with a group size of "4" give 3. A zero or non-numeric group size makes the quotient
-            ' infinite or NaN, and the Short conversion throws.
-            Paste_sClm = Hedar.Paste_SelectClm / Val(Hedar.SetClm6Para(Hedar.StartNo)) '選択行数
+            ' with a group size of "4" give 3. An empty or zero group size, as a pasted blank row
+            ' leaves, counts as 1, as an empty count does when a row is set.
+            Paste_sClm = Hedar.Paste_SelectClm / Max(Val(Hedar.SetClm6Para(Hedar.StartNo)), 1) '選択行数
             ' In ComType 1 a paste whose first target row has a read-only column 1 is refused.
             If DataGridView1.Rows(Hedar.Paste_StartNo).Cells(1).ReadOnly Then
                 MsgBox(My.Resources.msg021)
@@ -177,8 +177,8 @@ Partial Public Class MainDisp
                         Next celNum
                     ElseIf Hedar.SetClm1Para(cel + Hedar.Paste_StartNo) = Nothing Then
                         ' An empty column 1 inherits RO from the row just above. Any other value
-                        ' there makes it RW.
-                        Select Case Hedar.SetClm1Para(cel + Hedar.Paste_StartNo - 1)
+                        ' there, or no row above, makes it RW.
+                        Select Case If(Hedar.Paste_StartNo > 0, Hedar.SetClm1Para(cel + Hedar.Paste_StartNo - 1), Nothing)
                             Case Is = "RO"
                                 Hedar.SetClm1Para(cel + Hedar.Paste_StartNo) = "RO"
                                 Hedar.MRORW_No(cel + Hedar.Paste_StartNo) = 1
@@ -270,7 +270,7 @@ Partial Public Class MainDisp
                                 DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(celNum).Style.BackColor = Color.LightBlue
                             Next celNum
                         ElseIf Hedar.SetClm1Para(cel + Hedar.Paste_StartNo) = Nothing Then
-                            Select Case Hedar.SetClm1Para(cel + Hedar.Paste_StartNo)
+                            Select Case Hedar.SetClm1Para(cel + Hedar.Paste_StartNo - 1)
                                 Case Is = "RO"
                                     Hedar.SetClm1Para(cel + Hedar.Paste_StartNo) = "RO"
                                     Hedar.MRORW_No(cel + Hedar.Paste_StartNo) = 1

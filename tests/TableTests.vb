@@ -197,4 +197,38 @@ Public Class TableTests
         Ui.Run(Sub() locked = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).ReadOnly).ToArray())
         Assert.Equal({False, False, True, False, True}, locked)
     End Sub
+
+    <Fact>
+    Public Sub ABlankRowPastedIntoTheFirstRowBecomesRWAndPastesOnOnSystem2()
+        Dim form = Page4(2)
+        AddRow(form, "12")
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.CmbDataNo1.SelectedItem = "--"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        CopyPaste(form, 1, 0)
+        ' The pasted blank row has no group size left.
+        CopyPaste(form, 0, 1)
+        Assert.Equal({"RW", "RW"}, Rows(form).Select(Function(r) r.Split("|"c)(1)))
+    End Sub
+
+    <Fact>
+    Public Sub PasteOfABlankGroupBelowAnRORowMakesAllItsRowsROOnSystem2()
+        Dim form = Page4(2)
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.CmbDataNo1.SelectedItem = "RO"
+                                            d.Cmb_Kiki.SelectedIndex = 0
+                                            d.TxtDataNo2.Text = "0012"
+                                            d.TxtDataNo3.Text = "12"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.CmbDataNo1.SelectedItem = "--"
+                                            d.TxtDataNo6.Text = "2"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        CopyPaste(form, 1, 1, 2)
+        Assert.Equal({1, 1, 1}, GARVINOR.Hedar.MRORW_No.Take(3))
+    End Sub
+
 End Class
