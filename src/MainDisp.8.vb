@@ -338,8 +338,7 @@ Partial Public Class MainDisp
     End Sub
     ''' <summary>
     ''' Moves the 500 current rows into the _old buffers and then empties them, so a following paste
-    ''' can restore them. All these arrays need at least 500 entries. The M..._old arrays and
-    ''' Talvilio_flg_old are not written here, so they keep whatever was stored last.
+    ''' can restore them. All these arrays need at least 500 entries.
     ''' </summary>
     Private Sub Data_clear()
         Dim rowno As Integer
@@ -356,6 +355,12 @@ Partial Public Class MainDisp
             Hedar.SetClm45Para_old(rowno) = Hedar.SetClm45Para(rowno)
             Hedar.SetClm5Para_old(rowno) = Hedar.SetClm5Para(rowno)
             Hedar.SetClm6Para_old(rowno) = Hedar.SetClm6Para(rowno)
+            Hedar.MRORW_No_old(rowno) = Hedar.MRORW_No(rowno)
+            Hedar.MType_No_old(rowno) = Hedar.MType_No(rowno)
+            Hedar.MKiki_No_old(rowno) = Hedar.MKiki_No(rowno)
+            Hedar.MKiki_SubNo_old(rowno) = Hedar.MKiki_SubNo(rowno)
+            Hedar.MDataItem_No_old(rowno) = Hedar.MDataItem_No(rowno)
+            Hedar.Talvilio_flg_old(rowno) = Hedar.Talvilio_flg(rowno)
 
 
             Hedar.SetClm1Para(rowno) = Nothing

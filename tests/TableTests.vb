@@ -231,4 +231,31 @@ Public Class TableTests
         Assert.Equal({1, 1, 1}, GARVINOR.Hedar.MRORW_No.Take(3))
     End Sub
 
+    <Fact>
+    Public Sub PasteAfterAModeSwitchTakesTheClearedRowWithItsNumbers()
+        Dim form = Page4(4)
+        Ui.Run(Sub() SelectRow(form, 0))
+        Dialog(form.ToolStripMenuItem2, Sub(d)
+                                            d.Cmb_Kiki.SelectedItem = "01_Unit"
+                                            d.Cmb_Dataitem.SelectedIndex = 0
+                                            d.Cmb_Dataitem.SelectedIndex = 2
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Ui.Run(Sub()
+                   SelectRow(form, 1)
+                   form.ToolStripMenuItem5.PerformClick()
+                   form.Btn_Back.PerformClick()
+                   form.Btn_Back.PerformClick()
+                   form.Btn_Back.PerformClick()
+                   ' Leaving the new-table mode clears the table into the paste buffers.
+                   form.RbtPara4.Checked = True
+                   form.Btn_Next.PerformClick()
+                   form.Btn_Next.PerformClick()
+                   form.Btn_Next.PerformClick()
+                   SelectRow(form, 0)
+                   form.ToolStripMenuItem6.PerformClick()
+               End Sub)
+        Assert.Equal("0003", Rows(form)(0).Split("|"c)(4))
+        Assert.Equal({1, 2}, {GARVINOR.Hedar.MType_No(0), GARVINOR.Hedar.MDataItem_No(0)})
+    End Sub
 End Class
