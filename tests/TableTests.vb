@@ -264,4 +264,65 @@ Public Class TableTests
         Ui.Run(Sub() locked = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).ReadOnly).ToArray())
         Assert.Equal({False, False, True, False, True}, locked)
     End Sub
+
+    <Fact>
+    Public Sub ABlankRowPastedIntoTheFirstRowBecomesRWAndPastesOnOnSystem2()
+        Dim form = Page4(2)
+        AddRow(form, "12")
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.CmbDataNo1.SelectedItem = "--"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        CopyPaste(form, 1, 0)
+        ' The pasted blank row has no group size left.
+        CopyPaste(form, 0, 1)
+        Assert.Equal({"RW", "RW"}, Rows(form).Select(Function(r) r.Split("|"c)(1)))
+    End Sub
+
+    <Fact>
+    Public Sub PasteOfABlankGroupBelowAnRORowMakesAllItsRowsROOnSystem2()
+        Dim form = Page4(2)
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.CmbDataNo1.SelectedItem = "RO"
+                                            d.Cmb_Kiki.SelectedIndex = 0
+                                            d.TxtDataNo2.Text = "0012"
+                                            d.TxtDataNo3.Text = "12"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.CmbDataNo1.SelectedItem = "--"
+                                            d.TxtDataNo6.Text = "2"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        CopyPaste(form, 1, 1, 2)
+        Assert.Equal({1, 1, 1}, GARVINOR.Hedar.MRORW_No.Take(3))
+    End Sub
+
+    <Fact>
+    Public Sub PasteAfterAModeSwitchTakesTheClearedRowWithItsNumbers()
+        Dim form = Page4(4)
+        Ui.Run(Sub() SelectRow(form, 0))
+        Dialog(form.ToolStripMenuItem2, Sub(d)
+                                            d.Cmb_Kiki.SelectedItem = "01_Unit"
+                                            d.Cmb_Dataitem.SelectedIndex = 0
+                                            d.Cmb_Dataitem.SelectedIndex = 2
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Ui.Run(Sub()
+                   SelectRow(form, 1)
+                   form.ToolStripMenuItem5.PerformClick()
+                   form.Btn_Back.PerformClick()
+                   form.Btn_Back.PerformClick()
+                   form.Btn_Back.PerformClick()
+                   ' Leaving the new-table mode clears the table into the paste buffers.
+                   form.RbtPara4.Checked = True
+                   form.Btn_Next.PerformClick()
+                   form.Btn_Next.PerformClick()
+                   form.Btn_Next.PerformClick()
+                   SelectRow(form, 0)
+                   form.ToolStripMenuItem6.PerformClick()
+               End Sub)
+        Assert.Equal("0003", Rows(form)(0).Split("|"c)(4))
+        Assert.Equal({1, 2}, {GARVINOR.Hedar.MType_No(0), GARVINOR.Hedar.MDataItem_No(0)})
+    End Sub
 End Class
