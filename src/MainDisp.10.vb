@@ -14,7 +14,7 @@ Partial Public Class MainDisp
         Dim StrText1 As String = Nothing
         Dim StrText2 As String = Nothing
         Dim StrSheet21 As String
-        Dim iNum As Short
+        Dim iNum As Double
         Dim FF As Integer
 
         ' Pages up to and including the next one are shown first, so the next index exists to
@@ -165,10 +165,9 @@ Partial Public Class MainDisp
                     MsgBox(My.Resources.msg108)
                     Exit Sub
                 End If
-                ' iNum is 0 when TextBox1 is empty, holds text Val cannot read, or holds a value
-                ' outside the Short range. Values over 500 and values below 0 are both reset to
-                ' 500. Processing continues, and the row count further down is read again from
-                ' TextBox1.Text.
+                ' iNum is 0 when TextBox1 is empty or holds text Val cannot read. Values over 500
+                ' and values below 0 are both reset to 500. Processing continues, and the row count
+                ' further down is read again from TextBox1.Text.
                 If iNum > 500 Then
                     MsgBox(My.Resources.msg018)
                     TextBox1.Text = "500"
@@ -536,6 +535,7 @@ Partial Public Class MainDisp
                             If Hedar.StartPara_flg = True Then
                                 DataGridView1.Columns.Clear()
                                 Call DataGridViewMake()
+                                Hedar.Color_Flg = False
                                 For i As Integer = 0 To Hedar.Max_Count
                                     DataGridView1.Rows(i).Cells(0).Value = Hedar.SetClm5Para(i)
                                     DataGridView1.Rows(i).Cells(1).Value = Hedar.SetClm1Para(i)
@@ -744,6 +744,7 @@ Partial Public Class MainDisp
                                         ' With Chk_PLC checked, every row address counts up from
                                         ' TxtSysNo2. Row 0 keeps the typed text and the other rows
                                         ' use the numeric value.
+                                        Hedar.Color_Flg = False
                                         For i As Integer = 0 To Hedar.Max_Count
                                             If i = 0 Then
                                                 Hedar.PLC_Addres_Old = TxtSysNo2.Text

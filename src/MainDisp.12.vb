@@ -224,10 +224,7 @@ Partial Public Class MainDisp
                 End Select
 
             Case 3
-                Dim Max_point As Int16
-                ' Val returns a Double, which is converted to Int16 here. A value outside the
-                ' Int16 range raises an error, and the handler resumes at the next statement with
-                ' Max_point still 0.
+                Dim Max_point As Double
                 Max_point = Val(TextBox1.Text) '設定クラス数
                 ' Comparing with Nothing is also true for an empty box. On each rejection the
                 ' following page is hidden and this page is selected again, so the wizard cannot
@@ -630,6 +627,7 @@ Partial Public Class MainDisp
                                 ' in SetClm5Para rather than being renumbered.
                                 DataGridView1.Columns.Clear()
                                 Call DataGridViewMake()
+                                Hedar.Color_Flg = False
                                 For r = 0 To Hedar.Max_Count
                                     '表の最大行数分ループ
                                     DataGridView1.Rows(r).Cells(0).Value = Hedar.SetClm5Para(r)
@@ -852,6 +850,7 @@ Partial Public Class MainDisp
                                     Else
                                         ' With the box checked, row 0 keeps the start address as
                                         ' typed, and row r gets start + r.
+                                        Hedar.Color_Flg = False
                                         For r = 0 To Hedar.Max_Count
                                             '表の最大行数分ループ
                                             'アドレス 1から連番で振る 予めTxtSysNo2.Textに値を入れておく必要あり

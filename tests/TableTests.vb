@@ -135,6 +135,37 @@ Public Class TableTests
                End Sub)
     End Sub
 
+    ''' <summary>A table of two PLC rows cuts a block of three short; the auto-address table then
+    ''' built, on entering page 4 by its tab or by Next, locks only the block's own rows.</summary>
+    <Fact>
+    Public Sub AutoAddressTableAfterABlockCutShortLocksOnlyTheBlock()
+        Dim locked As Boolean() = Nothing
+        Dim form = Page4(2)
+        Dialog(form.ToolStripMenuItem1, Sub(d)
+                                            d.Cmb_Kiki.SelectedIndex = 0
+                                            d.TxtDataNo3.Text = "12"
+                                            d.TxtDataNo6.Text = "3"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Dim tab As Action = Sub()
+                                form.TabControl1.SelectedIndex = 3
+                                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.TabControl1, {EventArgs.Empty})
+                            End Sub
+        For Each enter As Action In {tab, AddressOf form.Btn_Next.PerformClick}
+            Ui.Run(Sub()
+                       form.Btn_Back.PerformClick()
+                       form.Chk_PLC.Checked = True
+                       form.TextBox1.Text = "2"
+                       form.Btn_Next.PerformClick()
+                       form.Btn_Back.PerformClick()
+                       form.Chk_PLC.Checked = False
+                       enter()
+                       locked = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).ReadOnly).ToArray()
+                   End Sub)
+            Assert.Equal({False, True, True}, locked)
+        Next
+    End Sub
+
     <Fact>
     Public Sub InsertAddsARowAndRenumbersTheAddresses()
         Dim form = Page4()
