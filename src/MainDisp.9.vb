@@ -175,6 +175,9 @@ Partial Public Class MainDisp
             Me.Chk_PLC.Visible = False
             Me.TextBox1.Visible = False
 
+            Me.Lbl_Sheet.Text = My.Resources.csvmsg030 & vbCrLf & vbCrLf & My.Resources.msg106 & vbCrLf & My.Resources.msg101 & vbCrLf & My.Resources.msg102
+            Me.Lbl_Sheet2.Text = My.Resources.msg049 & vbCrLf & My.Resources.msg109 & vbCrLf & My.Resources.msg110 & vbCrLf & My.Resources.msg111 & vbCrLf & My.Resources.msg112 & vbCrLf & vbCrLf & My.Resources.msg050 & vbCrLf & My.Resources.msg113 & vbCrLf & vbCrLf & My.Resources.commsg015 & vbCrLf & My.Resources.msg115
+
         End If
 
     End Sub
@@ -306,8 +309,9 @@ Partial Public Class MainDisp
 
     Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
         ' This reads the current cell, not e.RowIndex. A click in a column header carries row -1
-        ' but leaves the current cell unchanged, so InRow keeps the last data row.
-        InRow = DataGridView1.CurrentCell.RowIndex
+        ' but leaves the current cell unchanged, so InRow keeps the last data row; with no current
+        ' cell, as in an empty grid, InRow is left as it was.
+        If DataGridView1.CurrentCell IsNot Nothing Then InRow = DataGridView1.CurrentCell.RowIndex
     End Sub
 
     Private Sub ToolStripContainer1_TopToolStripPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

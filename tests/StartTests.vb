@@ -75,6 +75,18 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub RbtComm5AfterSystemOneShowsSystemFiveTexts()
+        Dim form = Ui.Main()
+        Ui.Run(Sub()
+                   form.RbtComm1.Checked = True
+                   form.RbtComm5.Checked = True
+                   Assert.Equal(4, GARVINOR.Hedar.ComType)
+                   Assert.StartsWith(R.csvmsg030 & vbCrLf & vbCrLf & R.msg106, form.Lbl_Sheet.Text)
+                   Assert.DoesNotContain(R.msg075, form.Lbl_Sheet2.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PlcRowsAndModbusChoiceShapeTheTable()
         Dim form = Ui.Main()
         Ui.Run(Sub()
@@ -90,7 +102,15 @@ Public Class StartTests
                    Assert.Equal(4, GARVINOR.Hedar.Max_Count)
                    Assert.Equal(5, form.DataGridView1.Rows.Count)
                    Assert.Equal("104", form.DataGridView1.Rows(4).Cells(0).Value)
+                   ' A count past a Short's range is cut to 500 like any count over 500.
+                   form.Btn_Back.PerformClick()
+                   form.TextBox1.Text = "40000"
+                   form.Btn_Next.PerformClick()
+                   Assert.Equal("500", form.TextBox1.Text)
+                   Assert.Equal(499, GARVINOR.Hedar.Max_Count)
+                   Assert.Equal(500, form.DataGridView1.Rows.Count)
                End Sub)
+        Assert.Equal({R.msg018}, Ui.Messages)
     End Sub
 
     <Fact>
