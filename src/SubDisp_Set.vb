@@ -1341,12 +1341,27 @@ L1:
 
                             MainDisp.DataGridView1.Rows.RemoveAt(i)
                         Next
-                        ' Max_Count drops by the number of removed rows, and stored counts past
-                        ' the new end are cleared by the loop below.
+                        ' Max_Count drops by the number of removed rows, the row state after the
+                        ' block moves up by them, and stored counts past the new end are cleared
+                        ' by the loop below.
                         Max_Count = Max_Count - gxw
                         If i < Max_Count Then
-                            For Cnt = InRow + LastNo To Max_Count
-                                SetClm6Para(Cnt) = SetClm6Para(Cnt + (gxw - 1))
+                            For Cnt = InRow + LastNo - gxw To Max_Count
+                                SetClm1Para(Cnt) = SetClm1Para(Cnt + gxw)
+                                SetClm2Para(Cnt) = SetClm2Para(Cnt + gxw)
+                                SetClm2Paras(Cnt) = SetClm2Paras(Cnt + gxw)
+                                SetClm3Para(Cnt) = SetClm3Para(Cnt + gxw)
+                                SetClm4Para(Cnt) = SetClm4Para(Cnt + gxw)
+                                SetClm4Paras(Cnt) = SetClm4Paras(Cnt + gxw)
+                                SetClm45Para(Cnt) = SetClm45Para(Cnt + gxw)
+                                SetClm5Para(Cnt) = SetClm5Para(Cnt + gxw)
+                                SetClm6Para(Cnt) = SetClm6Para(Cnt + gxw)
+                                MRORW_No(Cnt) = MRORW_No(Cnt + gxw)
+                                MType_No(Cnt) = MType_No(Cnt + gxw)
+                                MKiki_No(Cnt) = MKiki_No(Cnt + gxw)
+                                MKiki_SubNo(Cnt) = MKiki_SubNo(Cnt + gxw)
+                                MDataItem_No(Cnt) = MDataItem_No(Cnt + gxw)
+                                Talvilio_flg(Cnt) = Talvilio_flg(Cnt + gxw)
                             Next
                         Else
                             For Cnt = InRow To Max_Count

@@ -138,7 +138,7 @@ Public Class TableTests
     End Sub
 
     <Fact>
-    Public Sub ChangeGrowingABlockMovesTheRowsAfterIt()
+    Public Sub ChangingABlockCountMovesTheRowsAfterIt()
         Dim form = Page4(2)
         AddRow(form, "12")
         Dialog(form.ToolStripMenuItem1, Sub(d)
@@ -159,6 +159,14 @@ Public Class TableTests
         Assert.Equal({"100|RW|00|00|0012|12|1", "101|RW|00|00|0012|12|3", "102||||||", "103||||||", "104|RW|00|00|0014|14|1"}, Rows(form))
         Assert.Equal({"RW", "0014", "1"}, {GARVINOR.Hedar.SetClm1Para(4), GARVINOR.Hedar.SetClm2Para(4), GARVINOR.Hedar.SetClm6Para(4)})
         Assert.Equal("103", GARVINOR.Hedar.PLC_Addres_Old)
+        ' Shrinking it again moves the row after it back up.
+        Ui.Run(Sub() SelectRow(form, 1))
+        Dialog(form.ToolStripMenuItem2, Sub(d)
+                                            d.TxtDataNo6.Text = "1"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Assert.Equal({"100|RW|00|00|0012|12|1", "101|RW|00|00|0012|12|1", "102|RW|00|00|0014|14|1"}, Rows(form))
+        Assert.Equal({"RW", "0014", "1"}, {GARVINOR.Hedar.SetClm1Para(2), GARVINOR.Hedar.SetClm2Para(2), GARVINOR.Hedar.SetClm6Para(2)})
     End Sub
 
     <Fact>
