@@ -1225,7 +1225,7 @@ L1:
                         ' With Max_Count 0, the added rows are inserted or appended, and then
                         ' every header is renumbered.
                         If Max_Count = 0 Then
-                            For i = LastNo + 1 To LastNo + (gxw - 1)
+                            For i = 1 To LastNo + (gxw - 1)
                                 If Max_Count > i Then
                                     MainDisp.DataGridView1.Rows.Insert(i)
                                 Else

@@ -138,6 +138,19 @@ Public Class TableTests
     End Sub
 
     <Fact>
+    Public Sub ChangeGrowingTheOnlyRowAddsTheBlocksRows()
+        Dim form = Page4(2)
+        AddRow(form, "12")
+        Ui.Run(Sub() SelectRow(form, 0))
+        Dialog(form.ToolStripMenuItem2, Sub(d)
+                                            d.TxtDataNo6.Text = "3"
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+        Assert.Equal({"100|RW|00|00|0012|12|3", "101||||||", "102||||||"}, Rows(form))
+        Assert.Equal(2, GARVINOR.Hedar.Max_Count)
+    End Sub
+
+    <Fact>
     Public Sub ChangingABlockCountMovesTheRowsAfterIt()
         Dim form = Page4(2)
         AddRow(form, "12")
