@@ -137,15 +137,20 @@ Public Class TableTests
         Assert.Equal({"100|RW|00|00|0012|20", "101|RW|00|00|0013|13"}, Rows(form))
     End Sub
 
+    ''' <summary>Changes the repeat count of row index (menu 2).</summary>
+    Private Sub ChangeCount(ByVal form As GARVINOR.MainDisp, ByVal index As Integer, ByVal count As String)
+        Ui.Run(Sub() SelectRow(form, index))
+        Dialog(form.ToolStripMenuItem2, Sub(d)
+                                            d.TxtDataNo6.Text = count
+                                            d.BtnSet.PerformClick()
+                                        End Sub)
+    End Sub
+
     <Fact>
     Public Sub ChangeGrowingTheOnlyRowAddsTheBlocksRows()
         Dim form = Page4(2)
         AddRow(form, "12")
-        Ui.Run(Sub() SelectRow(form, 0))
-        Dialog(form.ToolStripMenuItem2, Sub(d)
-                                            d.TxtDataNo6.Text = "3"
-                                            d.BtnSet.PerformClick()
-                                        End Sub)
+        ChangeCount(form, 0, "3")
         Assert.Equal({"100|RW|00|00|0012|12|3", "101||||||", "102||||||"}, Rows(form))
         Assert.Equal(2, GARVINOR.Hedar.Max_Count)
     End Sub
@@ -154,30 +159,14 @@ Public Class TableTests
     Public Sub ChangingABlockCountMovesTheRowsAfterIt()
         Dim form = Page4(2)
         AddRow(form, "12")
-        Dialog(form.ToolStripMenuItem1, Sub(d)
-                                            d.TxtDataNo6.Text = "2"
-                                            d.BtnSet.PerformClick()
-                                        End Sub)
-        Dialog(form.ToolStripMenuItem1, Sub(d)
-                                            d.TxtDataNo2.Text = "0014"
-                                            d.TxtDataNo3.Text = "14"
-                                            d.TxtDataNo6.Text = "1"
-                                            d.BtnSet.PerformClick()
-                                        End Sub)
-        Ui.Run(Sub() SelectRow(form, 1))
-        Dialog(form.ToolStripMenuItem2, Sub(d)
-                                            d.TxtDataNo6.Text = "3"
-                                            d.BtnSet.PerformClick()
-                                        End Sub)
+        AddRow(form, "12", "2")
+        AddRow(form, "14", "1")
+        ChangeCount(form, 1, "3")
         Assert.Equal({"100|RW|00|00|0012|12|1", "101|RW|00|00|0012|12|3", "102||||||", "103||||||", "104|RW|00|00|0014|14|1"}, Rows(form))
         Assert.Equal({"RW", "0014", "1"}, {GARVINOR.Hedar.SetClm1Para(4), GARVINOR.Hedar.SetClm2Para(4), GARVINOR.Hedar.SetClm6Para(4)})
         Assert.Equal("103", GARVINOR.Hedar.PLC_Addres_Old)
         ' Shrinking it again moves the row after it back up.
-        Ui.Run(Sub() SelectRow(form, 1))
-        Dialog(form.ToolStripMenuItem2, Sub(d)
-                                            d.TxtDataNo6.Text = "1"
-                                            d.BtnSet.PerformClick()
-                                        End Sub)
+        ChangeCount(form, 1, "1")
         Assert.Equal({"100|RW|00|00|0012|12|1", "101|RW|00|00|0012|12|1", "102|RW|00|00|0014|14|1"}, Rows(form))
         Assert.Equal({"RW", "0014", "1"}, {GARVINOR.Hedar.SetClm1Para(2), GARVINOR.Hedar.SetClm2Para(2), GARVINOR.Hedar.SetClm6Para(2)})
     End Sub
