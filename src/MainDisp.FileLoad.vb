@@ -11,7 +11,7 @@ Partial Public Class MainDisp
     ''' msg009, closes the file and clears Load_flg and Color_Flg. Values assigned before the
     ''' failure are left in place; the grid is rebuilt only after the whole file is read.
     ''' </summary>
-    Private Sub FileLoad1(Optional ByVal FileName As String = "Backup.dat")
+    Private Sub FileLoad1(Optional ByVal FileName As String = DataFile)
 
         Dim RecCount2 As Integer        'ファイル番号
         Dim MsgText1 As String            '編集したレコード文字列

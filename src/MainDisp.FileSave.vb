@@ -43,7 +43,7 @@ Partial Public Class MainDisp
         ChDir(My.Application.Info.DirectoryPath)
         End_flg = True
 
-        Const FilePath As String = "Backup.dat" 'バックアップファイル の存在するパス'
+        Const FilePath As String = DataFile 'バックアップファイル の存在するパス'
         Dim FileAtt As FileAttribute
 
         'バックアップファイルの属性解除。(属性が読み取り専用のままだと上書き保存ができない為)'
@@ -59,7 +59,7 @@ Partial Public Class MainDisp
         FileNumber = FreeFile()
 
         ' Output mode replaces any previous contents of the file.
-        FileOpen(FileNumber, "Backup.dat", OpenMode.Output)
+        FileOpen(FileNumber, FilePath, OpenMode.Output)
 
         DataWrite(FileNumber)
         FileClose(FileNumber)
@@ -70,9 +70,9 @@ Partial Public Class MainDisp
         '2019/06/12 追記（開始）
 
         ' 初期起動のポート情報をレジストに書き込む(終了時)
-        Call SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port", Port)
+        Call SaveSetting(REGNAME1, REGNAME2, "Port", Port)
         ' SaveSetting writes under the current user's VB and VBA Program Settings registry key.
-        Call SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port_Check", Port_Check)
+        Call SaveSetting(REGNAME1, REGNAME2, "Port_Check", Port_Check)
 
         '2019/06/12 追記（終了）
         monitorEnd = True

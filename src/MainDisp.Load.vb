@@ -174,11 +174,11 @@ Partial Public Class MainDisp
         ' ComType 0 goes with csvmsg010, the same text shown on RbtComm1.
         ComType = 0
         '通信ポート設定の取得
-        Port_Check = GetSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port_Check", "")
+        Port_Check = GetSetting(REGNAME1, REGNAME2, "Port_Check", "")
         ' GetSetting returns "" for Port_Check and "COM1" for Port when nothing has been saved
         ' yet. The port label is filled only when Port_Check is exactly "OK". Otherwise it is
         ' cleared, even though Port still holds a value.
-        Port = GetSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port", "COM1")
+        Port = GetSetting(REGNAME1, REGNAME2, "Port", "COM1")
         'ポートの値を表示
         If Port_Check = "OK" Then
             '通信ポートを表示

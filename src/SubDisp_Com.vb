@@ -5,7 +5,7 @@ Public Class SubDisp_Com
         Me.Button2.Text = My.Resources.btnmsg001                                                                            '閉じる
         Me.Cmd_Check.Text = My.Resources.btnmsg009                                                                          '確認
         'レジストリより取得
-        Hedar.Port_Check = GetSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port_Check", "")                                     'COM Port Check取得
+        Hedar.Port_Check = GetSetting(REGNAME1, REGNAME2, "Port_Check", "")                                     'COM Port Check取得
         ' Any other stored value, including the empty default when nothing was saved yet, leaves
         ' the result blank.
         Select Case Hedar.Port_Check
@@ -49,10 +49,10 @@ Public Class SubDisp_Com
         End If
         Hedar.Port = CStr((ComboBox1.SelectedItem))
         Hedar.Comm.Port = Hedar.Port                                                                                        '通信ポート
-        SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port", Hedar.Port)                                                     'レジストリに保存
+        SaveSetting(REGNAME1, REGNAME2, "Port", Hedar.Port)                                                     'レジストリに保存
         ' Port_Check is saved as currently held, from the last check of this port or from the
         ' registry at load.
-        SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port_Check", Hedar.Port_Check)                                         'レジストリに保存
+        SaveSetting(REGNAME1, REGNAME2, "Port_Check", Hedar.Port_Check)                                         'レジストリに保存
         MainDisp.Lbl_Port02.Text = Hedar.Port
         Hedar.Comm.ComMsgCheck = True
         Me.Close()
@@ -92,7 +92,7 @@ Public Class SubDisp_Com
         '編集内容をレジストリに書き込み
         Hedar.Port_Check = Lbl_Check.Text
         ' The shown OK or NG is stored and then shown again the next time this window opens.
-        SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port_Check", Hedar.Port_Check)                                         'レジストリにwrite
+        SaveSetting(REGNAME1, REGNAME2, "Port_Check", Hedar.Port_Check)                                         'レジストリにwrite
         '通信ポートをクローズする
         Hedar.Comm.PortClose()
     End Sub
@@ -109,7 +109,7 @@ Public Class SubDisp_Com
         End If
         Hedar.Port = CStr((ComboBox1.SelectedItem))
         Hedar.Comm.Port = Hedar.Port                                                                                        '通信ポート
-        SaveSetting("TALVILIO LORBEVIO", "TELRELOR-SIF01M", "Port", Hedar.Port)                                                     'レジストリに保存
+        SaveSetting(REGNAME1, REGNAME2, "Port", Hedar.Port)                                                     'レジストリに保存
         Hedar.Comm.ComMsgCheck = True
     End Sub
 End Class
