@@ -34,7 +34,7 @@ Partial Public Class MainDisp
                             ' Connection types 3 and 4 hide the controller option and its text
                             ' box.
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     Chk_PLC.Visible = False
                                     TextBox1.Visible = False
                                 Case Else
@@ -44,7 +44,7 @@ Partial Public Class MainDisp
                         ElseIf Hedar.StartPara_flg = True Then      'íºê⁄égÇ¡ÇƒÇ¢ÇÈÇ©
                             ' If neither test above holds, visibility stays as it was left.
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     Chk_PLC.Visible = False
                                     TextBox1.Visible = False
                                 Case Else

@@ -180,14 +180,14 @@ Err_Rtn:
         If InRow <> 0 Then
             ' An empty grid skips every row limit check.
             Select Case ComType
-                Case Is = 3, 4      'mvoXT‘J‘K
+                Case Hedar.TYPE.SE, Hedar.TYPE.Contal      'mvoXT‘J‘K
                     ' The limit is checked before the row is added, so types 3 and 4 stop at 25
                     ' rows and the others at 500.
                     If (InRow > 24) Then    'NH25Ýčł×Ä,LOsg6
                         MsgBox(My.Resources.Resources.msg072, MsgBoxStyle.OkOnly)
                         Exit Sub
                     End If
-                Case Is = 1         'RM-100,2
+                Case Hedar.TYPE.ASimate         'RM-100,2
                     'MaxAv\ăŇAsĘ0..@Row.index 1
                     'MaxAv\ăŇAsĘ1~  @Row.index 0..
                     If Max_Count = 0 Then
@@ -202,7 +202,7 @@ Err_Rtn:
                         MsgBox(My.Resources.Resources.msg071, MsgBoxStyle.OkOnly)
                         Exit Sub
                     End If
-                Case Is = 2         '2:RWv[@`u,M-100
+                Case Hedar.TYPE.AnyWire         '2:RWv[@`u,M-100
                     If (InRow > 499) Then    'NH500Ýčł×Ä,LOsg6
                         MsgBox(My.Resources.Resources.msg071, MsgBoxStyle.OkOnly)
                         Exit Sub
@@ -227,7 +227,7 @@ Err_Rtn:
             Set_Cancelflg = False
         Else
             'M-100ˇ@MK4800' MaxĎĚ2Ażˇ@M-10
-            If ComType <> 1 Then 'M-100ˇ@MK4800
+            If ComType <> Hedar.TYPE.ASimate Then 'M-100ˇ@MK4800
                 If InRow <> 0 Then 'LO\ăŇ
                     If Max_Count > -1 Or Max_Count < 500 Then
                         Maxold_Count = Max_Count

@@ -27,7 +27,7 @@ Partial Public Class MainDisp
       For Each objCell In DataGridView1.SelectedRows
          If boFirstFlag = False Then
             Hedar.EndNo = objCell.Index
-            If Hedar.ComType = 1 Then
+            If Hedar.ComType = Hedar.TYPE.ASimate Then
                Hedar.StartNo = objCell.Index
             End If
             boFirstFlag = True
@@ -58,7 +58,7 @@ Partial Public Class MainDisp
          MsgBox(Msg)
          Exit Sub
       End If
-      If Hedar.ComType = 1 Then
+      If Hedar.ComType = Hedar.TYPE.ASimate Then
          ' Val of SetClm6Para at InRow is used as a count. The delete is refused when it exceeds
          ' Max_Count.
          If Val(Hedar.SetClm6Para(Hedar.InRow)) > Hedar.Max_Count Then
@@ -80,7 +80,7 @@ Partial Public Class MainDisp
          Hedar.SetClm45Para_old(addres_cnt) = Hedar.SetClm45Para(addres_cnt)
 
          Select Case Hedar.ComType
-            Case 3, 4
+            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                ' For ComType 3 and 4 the column-5 snapshot comes from grid cell 0, not from
                ' SetClm5Para.
                Hedar.SetClm5Para_old(addres_cnt) = DataGridView1.Rows(addres_cnt).Cells(0).Value
@@ -97,7 +97,7 @@ Partial Public Class MainDisp
          Hedar.Talvilio_flg_old(addres_cnt) = Hedar.Talvilio_flg(addres_cnt)
       Next
       Select Case Hedar.ComType
-         Case 1   'インターロック
+         Case Hedar.TYPE.ASimate   'インターロック
 
             ' An interlock delete is refused when cell 1 of the row is read-only or cell 2 is
             ' empty.

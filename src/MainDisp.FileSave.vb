@@ -99,7 +99,7 @@ ErrEndPro:
         ' For ComType 3 and 4, Max_Count is clamped to 24, which is 25 channels because the loops
         ' run 0 To Max_Count inclusive. This changes the shared value, not just a local copy.
         Select Case ComType
-            Case 3, 4
+            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                 If Max_Count > 24 Then
                     Max_Count = 24
                 End If
@@ -141,7 +141,7 @@ ErrEndPro:
         ' Each header row has eight fields after the channel title. It must stay aligned with the
         ' per-channel fields below.
         Select Case ComType
-            Case 0
+            Case Hedar.TYPE.AB
                 Write(FileNumber, My.Resources.csvmsg004)
                 Write(FileNumber, My.Resources.csvmsg005)
                 Write(FileNumber, My.Resources.csvmsg006)
@@ -151,7 +151,7 @@ ErrEndPro:
                 Write(FileNumber, My.Resources.csvmsg026)
                 WriteLine(FileNumber, My.Resources.msg096)
 
-            Case 1
+            Case Hedar.TYPE.ASimate
                 Write(FileNumber, My.Resources.csvmsg004)
                 Write(FileNumber, My.Resources.csvmsg005)
                 Write(FileNumber, My.Resources.csvmsg006)
@@ -161,7 +161,7 @@ ErrEndPro:
                 Write(FileNumber, My.Resources.csvmsg014)
                 WriteLine(FileNumber, My.Resources.msg096)
 
-            Case 2
+            Case Hedar.TYPE.AnyWire
                 Write(FileNumber, My.Resources.csvmsg004)
                 Write(FileNumber, My.Resources.csvmsg005)
                 Write(FileNumber, My.Resources.csvmsg017)
@@ -190,7 +190,7 @@ ErrEndPro:
             'チャネルNo.
             Write(FileNumber, (i + 1).ToString)
 
-            If ComType <> 1 Then
+            If ComType <> Hedar.TYPE.ASimate Then
                 For j = 0 To 7
                     Select Case j
                         Case 5
@@ -330,7 +330,7 @@ ErrEndPro:
 
             ' Only ComType 1 gets a seventh column. The header and width code uses Columns(6) only
             ' in that case.
-            If ComType = 1 Then
+            If ComType = Hedar.TYPE.ASimate Then
                 clm7.DataPropertyName = "Clm7"        '表示するテーブルのフィールド名
                 clm7.Name = "Clm7"                    'カラムのデフォルト名
                 clm7.HeaderText = "Clm7"              'カラムのヘッダーにセットする名前
@@ -339,14 +339,14 @@ ErrEndPro:
 
             'ヘッダーテキスト設定
             Select Case ComType
-                Case 0    '2019/03/04 正式発売版から変更箇所。"RI-SA01"追加。（開始）
+                Case Hedar.TYPE.AB    '2019/03/04 正式発売版から変更箇所。"RI-SA01"追加。（開始）
                     .Columns(0).HeaderText = My.Resources.csvmsg004
                     .Columns(1).HeaderText = My.Resources.csvmsg005
                     .Columns(2).HeaderText = My.Resources.csvmsg006
                     .Columns(3).HeaderText = My.Resources.csvmsg007
                     .Columns(4).HeaderText = My.Resources.csvmsg008
                     .Columns(5).HeaderText = My.Resources.csvmsg009
-                Case 1
+                Case Hedar.TYPE.ASimate
                     .Columns(0).HeaderText = My.Resources.csvmsg004
                     .Columns(1).HeaderText = My.Resources.csvmsg005
                     .Columns(2).HeaderText = My.Resources.csvmsg006
@@ -354,7 +354,7 @@ ErrEndPro:
                     .Columns(4).HeaderText = My.Resources.csvmsg008
                     .Columns(5).HeaderText = My.Resources.csvmsg009
                     .Columns(6).HeaderText = My.Resources.csvmsg014
-                Case 2
+                Case Hedar.TYPE.AnyWire
                     .Columns(0).HeaderText = My.Resources.csvmsg004
                     .Columns(1).HeaderText = My.Resources.csvmsg005
                     .Columns(2).HeaderText = My.Resources.csvmsg017
@@ -387,7 +387,7 @@ ErrEndPro:
                     Else
                         If Chk_PLC.Checked = False Then
                             Select Case ComType
-                                Case 0, 1, 2
+                                Case Hedar.TYPE.AB, Hedar.TYPE.ASimate, Hedar.TYPE.AnyWire
                                     For i = 0 To Max_Count                      'Max_Count 59 -> 63 Mod 2013.09.10
                                         DataGridView1.Rows.Add()
                                         .Rows(i).HeaderCell.Value = (i + 1).ToString
@@ -401,7 +401,7 @@ ErrEndPro:
 
                         Else
                             Select Case ComType
-                                Case 0, 1, 2
+                                Case Hedar.TYPE.AB, Hedar.TYPE.ASimate, Hedar.TYPE.AnyWire
                                     If TextBox1.Text <> Nothing Then
                                         ' TextBox1 holds a row count, so a value of N creates rows
                                         ' 0 to N-1. A value of 0 or non-numeric text gives -1, so
@@ -456,7 +456,7 @@ ErrEndPro:
 
             'カラム幅設定
             Select Case ComType
-                Case 1
+                Case Hedar.TYPE.ASimate
                     .Columns(0).Width = 100
                     .Columns(1).Width = 70
                     .Columns(2).Width = 120   '150 Mod 2013.08.30
@@ -467,7 +467,7 @@ ErrEndPro:
                     ' setClmNum adds the seventh column for ComType 1, so the loop below covers 6
                     ' or 7 columns. ComType 0 uses the Case Else widths.
                     setClmNum = 1
-                Case 2
+                Case Hedar.TYPE.AnyWire
                     .Columns(0).Width = 100
                     .Columns(1).Width = 60
                     .Columns(2).Width = 270

@@ -206,7 +206,7 @@ ERR_Timer:
                 If ret = 0 Then
                     ' For ComType 3 or 4, an equal first cell ends the loop, so those rows compare
                     ' as equal.
-                    If ComType = 3 Or ComType = 4 Then
+                    If ComType = Hedar.TYPE.SE Or ComType = Hedar.TYPE.Contal Then
                         Exit For
                     End If
                 Else

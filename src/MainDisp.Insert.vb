@@ -35,7 +35,7 @@ Partial Public Class MainDisp
         '2014.11.18 Βεΰ΅
         InRow = DataGridView1.CurrentCell.RowIndex
         Select Case ComType
-            Case 3, 4
+            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                 ' Max_Count is the highest used index, since every loop runs 0 To Max_Count. For
                 ' types 3 and 4 the row index must also stay at 23 or below.
                 If ((Max_Count + 1) > 24) Then
@@ -46,7 +46,7 @@ Partial Public Class MainDisp
                     MsgBox(My.Resources.msg074, MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
-            Case 1
+            Case Hedar.TYPE.ASimate
                 If (Max_Count >= 499) Then
                     MsgBox(My.Resources.msg073, MsgBoxStyle.OkOnly)
                     Exit Sub
@@ -83,7 +83,7 @@ Partial Public Class MainDisp
 
         DataGridView1.Focus()
 
-        If ComType = 1 Then
+        If ComType = Hedar.TYPE.ASimate Then
             'ΗΤΔή
             If SetClm6Para(InRow) = vbNullString Then
                 SetClm6Para(InRow) = SetClm6Para(InRow - 1)
@@ -478,11 +478,11 @@ Partial Public Class MainDisp
                 DataGridView1.Rows(j).Cells(4).Value = SetClm2Para(j)
                 ' The cell that each setting is shown in depends on ComType.
                 Select Case ComType
-                    Case 0
+                    Case Hedar.TYPE.AB
                         DataGridView1.Rows(j).Cells(2).Value = SetClm4Para(j)
                         DataGridView1.Rows(j).Cells(3).Value = SetClm45Para(j)
                         DataGridView1.Rows(j).Cells(5).Value = SetClm3Para(j)
-                    Case 2
+                    Case Hedar.TYPE.AnyWire
                         DataGridView1.Rows(j).Cells(2).Value = SetClm4Para(j)
                     Case Else
                         ' Each row covers 20 registers, shown as first and last joined by resource

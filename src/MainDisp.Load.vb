@@ -172,7 +172,7 @@ Partial Public Class MainDisp
         '通信状態の初期値設定
         Me.Label2.Text = My.Resources.csvmsg010
         ' ComType 0 goes with csvmsg010, the same text shown on RbtComm1.
-        ComType = 0
+        ComType = Hedar.TYPE.AB
         '通信ポート設定の取得
         Port_Check = GetSetting(REGNAME1, REGNAME2, "Port_Check", "")
         ' GetSetting returns "" for Port_Check and "COM1" for Port when nothing has been saved

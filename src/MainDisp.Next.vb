@@ -52,13 +52,13 @@ Partial Public Class MainDisp
                     FileLoad1() '起動時のみ実行
                     Hedar.Kidou_Load_flg = False
                     Select Case Hedar.ComType
-                        Case 0
+                        Case Hedar.TYPE.AB
                             RbtComm1.Checked = True
-                        Case 1
+                        Case Hedar.TYPE.ASimate
                             RbtComm2.Checked = True
-                        Case 2
+                        Case Hedar.TYPE.AnyWire
                             RbtComm3.Checked = True
-                        Case 3
+                        Case Hedar.TYPE.SE
                             RbtComm4.Checked = True
                         ' Any ComType above 3, or a negative one, selects RbtComm5.
                         Case Else
@@ -71,7 +71,7 @@ Partial Public Class MainDisp
                 Btn_Back.Visible = True
 
                 Select Case Hedar.ComType
-                    Case 0
+                    Case Hedar.TYPE.AB
                         Label2.Text = My.Resources.csvmsg010
                         ' StartPara 0 and 1 show the same sheet text. Other values omit the msg075
                         ' and msg114 lines.
@@ -83,7 +83,7 @@ Partial Public Class MainDisp
                             Case Else
                                 Lbl_Sheet2.Text = My.Resources.msg049 & vbNewLine & My.Resources.msg109 & vbNewLine & My.Resources.msg110 & vbNewLine & My.Resources.msg111 & vbNewLine & My.Resources.msg112 & vbNewLine & vbNewLine & My.Resources.msg050 & vbNewLine & My.Resources.msg113 & vbNewLine & vbNewLine & My.Resources.commsg015 & vbNewLine & My.Resources.msg115
                         End Select
-                    Case 1
+                    Case Hedar.TYPE.ASimate
                         Label2.Text = My.Resources.csvmsg011
                         Select Case Hedar.StartPara
                             Case 0
@@ -93,7 +93,7 @@ Partial Public Class MainDisp
                             Case Else
                                 Lbl_Sheet2.Text = My.Resources.msg049 & vbNewLine & My.Resources.msg109 & vbNewLine & My.Resources.msg110 & vbNewLine & My.Resources.msg111 & vbNewLine & My.Resources.msg112 & vbNewLine & vbNewLine & My.Resources.msg050 & vbNewLine & My.Resources.msg113 & vbNewLine & vbNewLine & My.Resources.commsg015 & vbNewLine & My.Resources.msg115
                         End Select
-                    Case 2
+                    Case Hedar.TYPE.AnyWire
                         Label2.Text = My.Resources.csvmsg012
                         Select Case Hedar.StartPara
                             Case 0
@@ -106,7 +106,7 @@ Partial Public Class MainDisp
                     ' Only ComType 3 sets Lbl_Sheet2 here. Other values change only Label2 and
                     ' leave the sheet text as it was.
                     Case Else
-                        If Hedar.ComType = 3 Then
+                        If Hedar.ComType = Hedar.TYPE.SE Then
                             Label2.Text = My.Resources.csvmsg013
                             Lbl_Sheet2.Text = My.Resources.msg049 & vbNewLine & My.Resources.msg109 & vbNewLine & My.Resources.msg110 & vbNewLine & My.Resources.msg111 & vbNewLine & My.Resources.msg112 & vbNewLine & vbNewLine & My.Resources.msg050 & vbNewLine & My.Resources.msg113 & vbNewLine & vbNewLine & My.Resources.commsg015 & vbNewLine & My.Resources.msg115
                         Else
@@ -124,7 +124,7 @@ Partial Public Class MainDisp
                         ' Chk_PLC and TextBox1 stays as the last visit left it.
                         If Hedar.ComType <> Hedar.ComType_old Then
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     Chk_PLC.Visible = False
                                     TextBox1.Visible = False
                                 Case Else
@@ -134,7 +134,7 @@ Partial Public Class MainDisp
                         Else
                             If Hedar.StartPara_flg = True Then
                                 Select Case Hedar.ComType
-                                    Case 3, 4
+                                    Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                         Chk_PLC.Visible = False
                                         TextBox1.Visible = False
                                     Case Else
@@ -255,7 +255,7 @@ Partial Public Class MainDisp
                             Hedar.Auto_address_old_Flg = Hedar.Auto_address_Flg
                             Hedar.Auto_address_Flg = False '自動入力不可
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     ' ComType 3 and 4 always use 25 rows (indexes 0 to 24),
                                     ' whatever TextBox1 holds.
                                     Hedar.Max_Count = 24
@@ -290,7 +290,7 @@ Partial Public Class MainDisp
                         If Hedar.ComType = Hedar.ComType_old Then
                             If Hedar.Auto_address_Flg = Hedar.Auto_address_old_Flg Then
                                 Select Case Hedar.ComType
-                                    Case 0, 1, 2 '三菱精緻-1
+                                    Case Hedar.TYPE.AB, Hedar.TYPE.ASimate, Hedar.TYPE.AnyWire '三菱精緻-1
                                         ' ComType 0 to 2 number their rows one address apart. For
                                         ' example, "100" gives 100, 101, 102 and so on.
                                         If Hedar.SetClm5Para(0) <> TxtSysNo2.Text Then
@@ -375,7 +375,7 @@ Partial Public Class MainDisp
                                 ' rebuilt from an empty state, using the current Max_Count.
                                 DataGridView1.Columns.Clear()
                                 Select Case Hedar.ComType
-                                    Case 3, 4
+                                    Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                         Hedar.Max_Count = 24
                                         Call DataGridViewMake()
                                         Hedar.Data_Clearflg = False
@@ -415,7 +415,7 @@ Partial Public Class MainDisp
                                             DataGridView1.Rows(i).Cells(3).Value = Hedar.SetClm45Para(i)
                                             DataGridView1.Rows(i).Cells(4).Value = Hedar.SetClm2Para(i)
                                             DataGridView1.Rows(i).Cells(5).Value = Hedar.SetClm3Para(i)
-                                            If Hedar.ComType = 1 Then
+                                            If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                 DataGridView1.Rows(i).Cells(6).Value = Hedar.SetClm6Para(i)
                                             End If
                                             ' RO rows are marked 1 in MRORW_No and tinted gray. RW
@@ -432,11 +432,11 @@ Partial Public Class MainDisp
                                                     DataGridView1.Rows(i).Cells(3).Style.BackColor = System.Drawing.Color.LightGray
                                                     DataGridView1.Rows(i).Cells(4).Style.BackColor = System.Drawing.Color.LightGray
                                                     DataGridView1.Rows(i).Cells(5).Style.BackColor = System.Drawing.Color.LightGray
-                                                    If Hedar.ComType = 1 Then DataGridView1.Rows(i).Cells(6).Style.BackColor = System.Drawing.Color.LightGray
+                                                    If Hedar.ComType = Hedar.TYPE.ASimate Then DataGridView1.Rows(i).Cells(6).Style.BackColor = System.Drawing.Color.LightGray
                                                 Case Else
                                                     Hedar.MRORW_No(i) = 0
                                             End Select
-                                            If Hedar.ComType = 1 Then
+                                            If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                 ' Color_Flg is cleared before this loop, so row 0 is
                                                 ' always read as a possible group head.
                                                 If Hedar.Color_Flg = False Then
@@ -510,7 +510,7 @@ Partial Public Class MainDisp
                                 ' Without a rebuild, only row 0 follows the current TxtSysNo2. For
                                 ' ComType 3 and 4 this also resets row 0's column 5 to "2".
                                 Select Case Hedar.ComType
-                                    Case 3, 4
+                                    Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                         If TxtSysNo2.Text = Nothing Then
                                             DataGridView1.Rows(0).Cells(0).Value = Nothing
                                         Else
@@ -543,7 +543,7 @@ Partial Public Class MainDisp
                                     DataGridView1.Rows(i).Cells(3).Value = Hedar.SetClm45Para(i)
                                     DataGridView1.Rows(i).Cells(4).Value = Hedar.SetClm2Para(i)
                                     DataGridView1.Rows(i).Cells(5).Value = Hedar.SetClm3Para(i)
-                                    If Hedar.ComType = 1 Then
+                                    If Hedar.ComType = Hedar.TYPE.ASimate Then
                                         DataGridView1.Rows(i).Cells(6).Value = Hedar.SetClm6Para(i)
                                     End If
                                     Select Case DataGridView1.Rows(i).Cells(1).Value
@@ -557,11 +557,11 @@ Partial Public Class MainDisp
                                             DataGridView1.Rows(i).Cells(3).Style.BackColor = System.Drawing.Color.LightGray
                                             DataGridView1.Rows(i).Cells(4).Style.BackColor = System.Drawing.Color.LightGray
                                             DataGridView1.Rows(i).Cells(5).Style.BackColor = System.Drawing.Color.LightGray
-                                            If Hedar.ComType = 1 Then DataGridView1.Rows(i).Cells(6).Style.BackColor = System.Drawing.Color.LightGray
+                                            If Hedar.ComType = Hedar.TYPE.ASimate Then DataGridView1.Rows(i).Cells(6).Style.BackColor = System.Drawing.Color.LightGray
                                         Case Else
                                             Hedar.MRORW_No(i) = 0
                                     End Select
-                                    If Hedar.ComType = 1 Then
+                                    If Hedar.ComType = Hedar.TYPE.ASimate Then
                                         If Hedar.Color_Flg = False Then
                                             DataGridView1.Rows(i).Cells(6).Value = Hedar.SetClm6Para(i)
                                             Siyou_Data2 = Val(Hedar.SetClm6Para(i))
@@ -610,7 +610,7 @@ Partial Public Class MainDisp
                             ' Whether or not the grid was rebuilt, row 0 is overwritten from the
                             ' current TxtSysNo2.
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     If TxtSysNo2.Text = Nothing Then
                                         Hedar.SetClm5Para(0) = TxtSysNo2.Text
                                     Else
@@ -636,7 +636,7 @@ Partial Public Class MainDisp
                             DataGridView1.Columns.Clear()
                             'データグリッドＭａｘカウント
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     Hedar.Max_Count = 24
                                     Call DataGridViewMake()
                                     Hedar.Data_Clearflg = False
@@ -671,7 +671,7 @@ Partial Public Class MainDisp
                             End Select
                         Else
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     If TxtSysNo2.Text = Nothing Then
                                         Hedar.SetClm5Para(0) = TxtSysNo2.Text
                                     Else
@@ -701,7 +701,7 @@ Partial Public Class MainDisp
                         If Hedar.StartPara_flg = True Then
                             DataGridView1.Columns.Clear()
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     Hedar.Max_Count = 24
                                     Call DataGridViewMake()
                                     Hedar.Data_Clearflg = False
@@ -737,7 +737,7 @@ Partial Public Class MainDisp
                                         DataGridView1.Rows(0).Cells(3).Value = Hedar.SetClm45Para(0)
                                         DataGridView1.Rows(0).Cells(4).Value = Hedar.SetClm2Para(0)
                                         DataGridView1.Rows(0).Cells(5).Value = Hedar.SetClm3Para(0)
-                                        If Hedar.ComType = 1 Then
+                                        If Hedar.ComType = Hedar.TYPE.ASimate Then
                                             DataGridView1.Rows(0).Cells(6).Value = Hedar.SetClm6Para(0)
                                         End If
                                     Else
@@ -762,7 +762,7 @@ Partial Public Class MainDisp
                                                 DataGridView1.Rows(i).Cells(3).Value = Nothing
                                                 DataGridView1.Rows(i).Cells(4).Value = Nothing
                                                 DataGridView1.Rows(i).Cells(5).Value = Nothing
-                                                If Hedar.ComType = 1 Then
+                                                If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                     DataGridView1.Rows(i).Cells(6).Value = Nothing
                                                 End If
                                             Else
@@ -771,7 +771,7 @@ Partial Public Class MainDisp
                                                 DataGridView1.Rows(i).Cells(3).Value = Hedar.SetClm45Para(i)
                                                 DataGridView1.Rows(i).Cells(4).Value = Hedar.SetClm2Para(i)
                                                 DataGridView1.Rows(i).Cells(5).Value = Hedar.SetClm3Para(i)
-                                                If Hedar.ComType = 1 Then
+                                                If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                     DataGridView1.Rows(i).Cells(6).Value = Hedar.SetClm6Para(i)
                                                 End If
                                             End If
@@ -786,11 +786,11 @@ Partial Public Class MainDisp
                                                     DataGridView1.Rows(i).Cells(3).Style.BackColor = System.Drawing.Color.LightGray
                                                     DataGridView1.Rows(i).Cells(4).Style.BackColor = System.Drawing.Color.LightGray
                                                     DataGridView1.Rows(i).Cells(5).Style.BackColor = System.Drawing.Color.LightGray
-                                                    If Hedar.ComType = 1 Then DataGridView1.Rows(i).Cells(6).Style.BackColor = System.Drawing.Color.LightGray
+                                                    If Hedar.ComType = Hedar.TYPE.ASimate Then DataGridView1.Rows(i).Cells(6).Style.BackColor = System.Drawing.Color.LightGray
                                                 Case Else
                                                     Hedar.MRORW_No(i) = 0
                                             End Select
-                                            If Hedar.ComType = 1 Then
+                                            If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                 If Hedar.Color_Flg = False Then
                                                     DataGridView1.Rows(i).Cells(6).Value = Hedar.SetClm6Para(i)
                                                     Siyou_Data2 = Val(Hedar.SetClm6Para(i))
@@ -839,7 +839,7 @@ Partial Public Class MainDisp
                             Hedar.StartPara_flg = False
                         Else
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     For i As Integer = 0 To Hedar.Max_Count
                                         If TxtSysNo2.Text = Nothing Then
                                             Hedar.SetClm5Para(i) = TxtSysNo2.Text
@@ -879,7 +879,7 @@ Partial Public Class MainDisp
                         If Hedar.StartPara_flg = True Then
                             DataGridView1.Columns.Clear()
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     Hedar.Max_Count = 24
                                     Call DataGridViewMake()
                                     Hedar.Data_Clearflg = False
@@ -914,7 +914,7 @@ Partial Public Class MainDisp
                             End Select
                         Else
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     For i As Integer = 0 To Hedar.Max_Count
                                         If TxtSysNo2.Text = Nothing Then
                                             Hedar.SetClm5Para(i) = TxtSysNo2.Text

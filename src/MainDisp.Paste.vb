@@ -27,7 +27,7 @@ Partial Public Class MainDisp
             If rowOK = False Then
                 Hedar.Paste_StartNo = row.Index
                 Hedar.Paste_EndNo = row.Index
-                If Hedar.ComType = 1 Then
+                If Hedar.ComType = Hedar.TYPE.ASimate Then
 
                     Hedar.Paste_StartNo = row.Index
 
@@ -48,7 +48,7 @@ Partial Public Class MainDisp
 
         rowOK = False
 
-        If Hedar.ComType = 1 Then
+        If Hedar.ComType = Hedar.TYPE.ASimate Then
             Hedar.Paste_SelectClm = Hedar.Paste_EndNo - Hedar.Paste_StartNo + 1
             ' Val returns a Double and assigning it to a Short rounds it, so this is the number of
             ' groups of the size held in column 6 of row StartNo. For example, 12 selected rows
@@ -109,7 +109,7 @@ Partial Public Class MainDisp
 
             ' Outside ComType 1 the grid uses columns 0 to 5. ComType 1 also uses column 6 for the
             ' group size.
-            If Hedar.ComType <> 1 Then '-------------------------------
+            If Hedar.ComType <> Hedar.TYPE.ASimate Then '-------------------------------
                 DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(0).Value = Hedar.SetClm5Para(cel + Hedar.Paste_StartNo)
                 ' RO sets MRORW_No 1 and greys the row, and RW sets 0 and whitens it. Any other
                 ' non-empty text becomes "--" with 2 and keeps its colour. An empty value is left
@@ -137,11 +137,11 @@ Partial Public Class MainDisp
                 ' ComType 0 shows columns 2, 3 and 5, and ComType 2 only column 2. Other types
                 ' renumber column 3 by position instead of copying it.
                 Select Case Hedar.ComType
-                    Case Is = 0
+                    Case Hedar.TYPE.AB
                         DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(2).Value = Hedar.SetClm4Para(cel + Hedar.Paste_StartNo)
                         DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(3).Value = Hedar.SetClm45Para(cel + Hedar.Paste_StartNo)
                         DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(5).Value = Hedar.SetClm3Para(cel + Hedar.Paste_StartNo)
-                    Case Is = 2
+                    Case Hedar.TYPE.AnyWire
                         DataGridView1.Rows(cel + Hedar.Paste_StartNo).Cells(2).Value = Hedar.SetClm4Para(cel + Hedar.Paste_StartNo)
                     Case Else
                         ' Numbering starts at 2 from the first row, so row 2 gets "4".
@@ -415,7 +415,7 @@ Partial Public Class MainDisp
             Hedar.Load_flg = False
             ' The PLC check box and TextBox1 appear in this mode only for ComType 0, 1 or 2.
             Select Case Hedar.ComType
-                Case Is = 0, 1, 2
+                Case Hedar.TYPE.AB, Hedar.TYPE.ASimate, Hedar.TYPE.AnyWire
                     Me.Chk_PLC.Visible = True
                     Me.TextBox1.Visible = True
                 Case Else

@@ -21,8 +21,8 @@ Partial Public Class MainDisp
             ' Systems 1 to 5 are numbered 0 to 4. Selprotcol is set every time, but ComType only
             ' when it differs, so both end with the same value.
             Selprotcol = 0
-            If ComType <> 0 Then
-                ComType = 0                           'システム１指定時
+            If ComType <> Hedar.TYPE.AB Then
+                ComType = Hedar.TYPE.AB                           'システム１指定時
                 If StartPara = 0 Then
                     StartPara = 0
                 End If
@@ -58,8 +58,8 @@ Partial Public Class MainDisp
         ElseIf sender Is RbtComm2 Then
 
             Selprotcol = 1
-            If ComType <> 1 Then
-                ComType = 1                           'システム２指定時
+            If ComType <> Hedar.TYPE.ASimate Then
+                ComType = Hedar.TYPE.ASimate                           'システム２指定時
                 If StartPara = 0 Then
                     StartPara = 0
                 End If
@@ -88,8 +88,8 @@ Partial Public Class MainDisp
         ElseIf sender Is RbtComm3 Then
 
             Selprotcol = 2
-            If ComType <> 2 Then
-                ComType = 2                           'システム３指定時
+            If ComType <> Hedar.TYPE.AnyWire Then
+                ComType = Hedar.TYPE.AnyWire                           'システム３指定時
                 If StartPara = 0 Then
                     StartPara = 0
                 End If
@@ -118,8 +118,8 @@ Partial Public Class MainDisp
         ElseIf sender Is RbtComm4 Then
 
             Selprotcol = 3
-            If ComType <> 3 Then
-                ComType = 3                           'システム４指定時
+            If ComType <> Hedar.TYPE.SE Then
+                ComType = Hedar.TYPE.SE                           'システム４指定時
                 If StartPara = 0 Then
                     StartPara = 0
                 End If
@@ -151,8 +151,8 @@ Partial Public Class MainDisp
             ' Any sender other than the first four buttons lands here, so RbtComm5, and any button
             ' later added to Handles, selects system 5.
             Selprotcol = 4                            'システム５指定時
-            If ComType <> 4 Then
-                ComType = 4                           'システム５指定時
+            If ComType <> Hedar.TYPE.Contal Then
+                ComType = Hedar.TYPE.Contal                           'システム５指定時
                 If StartPara = 0 Then
                     StartPara = 0
                 End If

@@ -70,13 +70,13 @@ Partial Public Class MainDisp
                     FileLoad1()
                     Hedar.Kidou_Load_flg = False
                     Select Case Hedar.ComType
-                        Case 0
+                        Case Hedar.TYPE.AB
                             RbtComm1.Checked = True
-                        Case 1
+                        Case Hedar.TYPE.ASimate
                             RbtComm2.Checked = True
-                        Case 2
+                        Case Hedar.TYPE.AnyWire
                             RbtComm3.Checked = True
-                        Case 3
+                        Case Hedar.TYPE.SE
                             RbtComm4.Checked = True
                         Case Else
                             RbtComm5.Checked = True
@@ -90,7 +90,7 @@ Partial Public Class MainDisp
                 If Hedar.ComType <> Hedar.ComType_old Then
                     '通信種別入れ替え時
                     Select Case Hedar.ComType
-                        Case 3, 4
+                        Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                             'メルセン、オムロン
                             Chk_PLC.Visible = False 'チェックボックス
                             TextBox1.Visible = False
@@ -103,7 +103,7 @@ Partial Public Class MainDisp
                         '画面初期化所停止フラグ
 
                         Select Case Hedar.ComType
-                            Case 3, 4
+                            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                 'メルセン、オムロン
                                 Chk_PLC.Visible = False 'チェックボックス
                                 TextBox1.Visible = False
@@ -123,7 +123,7 @@ Partial Public Class MainDisp
 
                 Select Case Hedar.ComType
 
-                    Case 0
+                    Case Hedar.TYPE.AB
                         Label2.Text = My.Resources.csvmsg010
                         Select Case Hedar.StartPara
                             Case 0, 1
@@ -140,7 +140,7 @@ Partial Public Class MainDisp
                                 My.Resources.msg050 & vbCrLf & My.Resources.msg113 & vbCrLf & vbCrLf & _
                                 My.Resources.commsg015 & vbCrLf & My.Resources.msg115
                         End Select
-                    Case 1
+                    Case Hedar.TYPE.ASimate
                         Label2.Text = My.Resources.csvmsg011
                         Select Case Hedar.StartPara
                             Case 0, 1
@@ -157,7 +157,7 @@ Partial Public Class MainDisp
                                 My.Resources.msg050 & vbCrLf & My.Resources.msg113 & vbCrLf & vbCrLf & _
                                 My.Resources.commsg015 & vbCrLf & My.Resources.msg115
                         End Select
-                    Case 2
+                    Case Hedar.TYPE.AnyWire
                         Label2.Text = My.Resources.csvmsg012
                         Select Case Hedar.StartPara
                             Case 0, 1
@@ -177,7 +177,7 @@ Partial Public Class MainDisp
                     ' Type 3 gets the shorter page text. Type 4 and above change only Label2, and
                     ' Lbl_Sheet2 keeps whatever text it held before.
                     Case Else
-                        If Hedar.ComType = 3 Then
+                        If Hedar.ComType = Hedar.TYPE.SE Then
                             Label2.Text = My.Resources.csvmsg013
                             Lbl_Sheet2.Text = My.Resources.msg049 & vbCrLf & _
                                My.Resources.msg109 & vbCrLf & My.Resources.msg110 & vbCrLf & _
@@ -199,7 +199,7 @@ Partial Public Class MainDisp
                         If Hedar.ComType <> Hedar.ComType_old Then
                             '通信種別入れ替え時
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     'メルセン、オムロン
                                     Chk_PLC.Visible = False 'チェックボックス
                                     TextBox1.Visible = False
@@ -211,7 +211,7 @@ Partial Public Class MainDisp
                             If Hedar.StartPara_flg = True Then
                                 '画面初期化所停止フラグ
                                 Select Case Hedar.ComType
-                                    Case 3, 4
+                                    Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                         'メルセン、オムロン
                                         Chk_PLC.Visible = False 'チェックボックス
                                         TextBox1.Visible = False
@@ -331,7 +331,7 @@ Partial Public Class MainDisp
                                 ' Types 3 and 4 fix the table at rows 0 to 24, which is 25 rows;
                                 ' other types use rows 0 to 499. For types 3 and 4 no rebuild is
                                 ' requested at this point.
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     'メルセン
                                     'オムロン
                                     Hedar.Max_Count = 24
@@ -359,7 +359,7 @@ Partial Public Class MainDisp
                             If Hedar.Auto_address_Flg = Hedar.Auto_address_old_Flg Then
                                 '自動アドレス計算変更なし
                                 Select Case Hedar.ComType
-                                    Case 0, 1, 2
+                                    Case Hedar.TYPE.AB, Hedar.TYPE.ASimate, Hedar.TYPE.AnyWire
                                         ' Types 0 to 2 number the rows one address apart. A start
                                         ' of 100 gives 100, 101, 102 and so on up to 100 +
                                         ' Max_Count. The values go straight into the grid, so the
@@ -457,7 +457,7 @@ Partial Public Class MainDisp
                                 DataGridView1.Columns.Clear()
                                 ' Types 3 and 4 fill only columns 0, 1, 4 and 5.
                                 Select Case Hedar.ComType
-                                    Case 3, 4
+                                    Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                         'メルセン
                                         'オムロン
                                         Hedar.Max_Count = 24
@@ -504,7 +504,7 @@ Partial Public Class MainDisp
                                             DataGridView1.Rows(r).Cells(5).Value = Hedar.SetClm3Para(r)
                                             ' Column 6 exists only for type 1, so it is filled and
                                             ' shaded only then.
-                                            If Hedar.ComType = 1 Then
+                                            If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                 DataGridView1.Rows(r).Cells(6).Value = Hedar.SetClm6Para(r)
                                             End If
                                             ' Only "RW" and "RO" are recognised. Any other value,
@@ -523,14 +523,14 @@ Partial Public Class MainDisp
                                                     DataGridView1.Rows(r).Cells(3).Style.BackColor = Color.LightGray
                                                     DataGridView1.Rows(r).Cells(4).Style.BackColor = Color.LightGray
                                                     DataGridView1.Rows(r).Cells(5).Style.BackColor = Color.LightGray
-                                                    If Hedar.ComType = 1 Then
+                                                    If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                         DataGridView1.Rows(r).Cells(6).Style.BackColor = Color.LightGray
                                                     End If
                                                 Case Else
                                                     Hedar.MRORW_No(r) = 0
                                             End Select
                                             'フリーエリア対応
-                                            If Hedar.ComType = 1 Then
+                                            If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                 ' Color_Flg carries an open run from one row to the
                                                 ' next, so rows must be visited in ascending order.
                                                 ' WK_data2 counts the head row as 1.
@@ -597,7 +597,7 @@ Partial Public Class MainDisp
                                 End Select
                             Else
                                 Select Case Hedar.ComType
-                                    Case 3, 4
+                                    Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                         If TxtSysNo2.Text = Nothing Then
                                             DataGridView1.Rows(0).Cells(0).Value = Nothing
                                         Else
@@ -636,7 +636,7 @@ Partial Public Class MainDisp
                                     DataGridView1.Rows(r).Cells(3).Value = Hedar.SetClm45Para(r)
                                     DataGridView1.Rows(r).Cells(4).Value = Hedar.SetClm2Para(r)
                                     DataGridView1.Rows(r).Cells(5).Value = Hedar.SetClm3Para(r)
-                                    If Hedar.ComType = 1 Then
+                                    If Hedar.ComType = Hedar.TYPE.ASimate Then
                                         DataGridView1.Rows(r).Cells(6).Value = Hedar.SetClm6Para(r)
                                     End If
                                     Select Case DataGridView1.Rows(r).Cells(1).Value
@@ -650,14 +650,14 @@ Partial Public Class MainDisp
                                             DataGridView1.Rows(r).Cells(3).Style.BackColor = Color.LightGray
                                             DataGridView1.Rows(r).Cells(4).Style.BackColor = Color.LightGray
                                             DataGridView1.Rows(r).Cells(5).Style.BackColor = Color.LightGray
-                                            If Hedar.ComType = 1 Then
+                                            If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                 DataGridView1.Rows(r).Cells(6).Style.BackColor = Color.LightGray
                                             End If
                                         Case Else
                                             Hedar.MRORW_No(r) = 0
                                     End Select
                                     'フリーエリア対応
-                                    If Hedar.ComType = 1 Then
+                                    If Hedar.ComType = Hedar.TYPE.ASimate Then
                                         If Hedar.Color_Flg = False Then
                                             DataGridView1.Rows(r).Cells(6).Value = Hedar.SetClm6Para(r)
                                             WK1_data = Hedar.SetClm6Para(r)
@@ -708,7 +708,7 @@ Partial Public Class MainDisp
                             ' Row 0 is rewritten from the start address whether or not the table
                             ' was rebuilt.
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     If TxtSysNo2.Text = Nothing Then
                                         Hedar.SetClm5Para(0) = TxtSysNo2.Text
                                     Else
@@ -733,7 +733,7 @@ Partial Public Class MainDisp
                         If Hedar.StartPara_flg = True Then
                             DataGridView1.Columns.Clear()
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     'メルセン
                                     'オムロン
                                     Hedar.Max_Count = 24
@@ -771,7 +771,7 @@ Partial Public Class MainDisp
                             End Select
                         Else
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     'メルセン
                                     'オムロン
                                     If TxtSysNo2.Text = Nothing Then
@@ -804,7 +804,7 @@ Partial Public Class MainDisp
                             '全てのデータと変えた時
                             DataGridView1.Columns.Clear()
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
 
                                     Hedar.Max_Count = 24
                                     Call DataGridViewMake()
@@ -844,7 +844,7 @@ Partial Public Class MainDisp
                                         DataGridView1.Rows(0).Cells(3).Value = Hedar.SetClm45Para(0)
                                         DataGridView1.Rows(0).Cells(4).Value = Hedar.SetClm2Para(0)
                                         DataGridView1.Rows(0).Cells(5).Value = Hedar.SetClm3Para(0)
-                                        If Hedar.ComType = 1 Then
+                                        If Hedar.ComType = Hedar.TYPE.ASimate Then
                                             DataGridView1.Rows(0).Cells(6).Value = Hedar.SetClm6Para(0)
                                         End If
                                     Else
@@ -870,7 +870,7 @@ Partial Public Class MainDisp
                                                 DataGridView1.Rows(r).Cells(3).Value = Nothing
                                                 DataGridView1.Rows(r).Cells(4).Value = Nothing
                                                 DataGridView1.Rows(r).Cells(5).Value = Nothing
-                                                If Hedar.ComType = 1 Then
+                                                If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                     DataGridView1.Rows(r).Cells(6).Value = Nothing
                                                 End If
                                             Else
@@ -879,7 +879,7 @@ Partial Public Class MainDisp
                                                 DataGridView1.Rows(r).Cells(3).Value = Hedar.SetClm45Para(r)
                                                 DataGridView1.Rows(r).Cells(4).Value = Hedar.SetClm2Para(r)
                                                 DataGridView1.Rows(r).Cells(5).Value = Hedar.SetClm3Para(r)
-                                                If Hedar.ComType = 1 Then
+                                                If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                     DataGridView1.Rows(r).Cells(6).Value = Hedar.SetClm6Para(r)
                                                 End If
                                             End If
@@ -894,14 +894,14 @@ Partial Public Class MainDisp
                                                     DataGridView1.Rows(r).Cells(3).Style.BackColor = Color.LightGray
                                                     DataGridView1.Rows(r).Cells(4).Style.BackColor = Color.LightGray
                                                     DataGridView1.Rows(r).Cells(5).Style.BackColor = Color.LightGray
-                                                    If Hedar.ComType = 1 Then
+                                                    If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                         DataGridView1.Rows(r).Cells(6).Style.BackColor = Color.LightGray
                                                     End If
                                                 Case Else
                                                     Hedar.MRORW_No(r) = 0
                                             End Select
                                             'フリーエリア対応
-                                            If Hedar.ComType = 1 Then
+                                            If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                 If Hedar.Color_Flg = False Then
                                                     DataGridView1.Rows(r).Cells(6).Value = Hedar.SetClm6Para(r)
                                                     WK1_data = Hedar.SetClm6Para(r)
@@ -953,7 +953,7 @@ Partial Public Class MainDisp
                         Else
                             '初期値の場合
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     For r = 0 To Hedar.Max_Count
                                         '表の最大行数分ループ
                                         If TxtSysNo2.Text = Nothing Then
@@ -997,7 +997,7 @@ Partial Public Class MainDisp
                             '全てのデータと変えた時
                             DataGridView1.Columns.Clear()
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
 
                                     Hedar.Max_Count = 24
                                     Call DataGridViewMake()
@@ -1039,7 +1039,7 @@ Partial Public Class MainDisp
                         Else
                             '初期値の場合
                             Select Case Hedar.ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     For r = 0 To Hedar.Max_Count
                                         '表の最大行数分ループ
                                         If TxtSysNo2.Text = Nothing Then

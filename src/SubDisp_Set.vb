@@ -61,7 +61,7 @@ Public Class SubDisp_Set
         ' swaps the unit combos for TxtDataNo4. 3 keeps only mode and address, with the channel
         ' read-only. ComType 4 has no case, so its controls keep the designer's visibility.
         Select Case ComType
-            Case 0
+            Case Hedar.TYPE.AB
                 If Talvilio_flg(InRow) = 0 Then
                     Cmb_Dataitem.Visible = True
                 Else
@@ -92,7 +92,7 @@ Public Class SubDisp_Set
                 TxtDataNo5.Visible = True
                 LblDataNo6.Visible = False
                 TxtDataNo6.Visible = False
-            Case 1
+            Case Hedar.TYPE.ASimate
                 If Talvilio_flg(InRow) = 0 Then
                     Cmb_Dataitem.Visible = True
                 Else
@@ -123,7 +123,7 @@ Public Class SubDisp_Set
                 TxtDataNo5.Visible = True
                 LblDataNo6.Visible = True
                 TxtDataNo6.Visible = True
-            Case 2
+            Case Hedar.TYPE.AnyWire
                 Cmb_Dataitem.Visible = False
                 Cmb_Kiki.Visible = False
                 LblDataNo1.Text = My.Resources.Resources.csvmsg005
@@ -150,7 +150,7 @@ Public Class SubDisp_Set
                 TxtDataNo5.Visible = True
                 LblDataNo6.Visible = False
                 TxtDataNo6.Visible = False
-            Case 3
+            Case Hedar.TYPE.SE
                 If Talvilio_flg(InRow) = 0 Then
                     Cmb_Dataitem.Visible = True
                 Else
@@ -205,7 +205,7 @@ Public Class SubDisp_Set
         Next i
 
         Select Case ComType
-            Case 2
+            Case Hedar.TYPE.AnyWire
                 Cmb_Kiki.Items.Add("Talvilio")
                 Cmb_No.Items.Add("0")
                 Cmb_SubNo.Items.Add("0")
@@ -260,7 +260,7 @@ Public Class SubDisp_Set
         Cont_Selectflg = True
         If Talvilio_flg(InRow) = 0 Then
             Rdb_Protocol1.Checked = True
-            If ComType <> 2 Then
+            If ComType <> Hedar.TYPE.AnyWire Then
                 Cmb_Kiki.Visible = True
             End If
         Else
@@ -280,7 +280,7 @@ Public Class SubDisp_Set
                     Else
                         RORW_No = MRORW_No(InRow)
                         Select Case ComType
-                            Case 3, 4
+                            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                 TxtDataNo3.Enabled = False
                             Case Else
                                 TxtDataNo3.Enabled = True
@@ -299,7 +299,7 @@ Public Class SubDisp_Set
                     If Cmb_Kiki.SelectedIndex = 0 Then
                         Cmb_Dataitem.Visible = False
                         Select Case ComType
-                            Case 2
+                            Case Hedar.TYPE.AnyWire
                                 TxtDataNo2.Text = vbNullString
                                 TxtDataNo4.Text = vbNullString
                             Case Else
@@ -318,7 +318,7 @@ Public Class SubDisp_Set
                     Else
                         TxtDataNo5.Text = MainDisp.TxtSysNo2.Text
                     End If
-                    If ComType = 1 Then
+                    If ComType = Hedar.TYPE.ASimate Then
                         TxtDataNo6.Text = vbNullString
                     End If
                 Else
@@ -331,7 +331,7 @@ Public Class SubDisp_Set
                     Else
                         RORW_No = MRORW_No(InRow - 1)
                         Select Case ComType
-                            Case 3, 4
+                            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                 TxtDataNo3.Enabled = False
                             Case Else
                                 TxtDataNo3.Enabled = True
@@ -357,7 +357,7 @@ Public Class SubDisp_Set
                         Cmb_Dataitem.SelectedIndex = DataItem_No
                         Cmb_Dataitem.Visible = True
                         Select Case ComType
-                            Case 2
+                            Case Hedar.TYPE.AnyWire
                                 If MainDisp.DataGridView1.Rows(InRow - 1).Cells(4).Value = vbNullString Then
                                     TxtDataNo2.Text = vbNullString
                                 Else
@@ -365,14 +365,14 @@ Public Class SubDisp_Set
                                     ' becomes "1201".
                                     TxtDataNo2.Text = Format(Val(MainDisp.DataGridView1.Rows(InRow - 1).Cells(4).Value) + 1)
                                 End If
-                            Case 3, 4
+                            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                 If MainDisp.DataGridView1.Rows(InRow - 1).Cells(4).Value = vbNullString Then
                                     TxtDataNo2.Text = vbNullString
                                 Else
                                     TxtDataNo2.Text = MainDisp.DataGridView1.Rows(InRow - 1).Cells(4).Value
                                 End If
                             Case Else
-                                If ComType = 1 Then
+                                If ComType = Hedar.TYPE.ASimate Then
                                     If SetClm2Para(InRow - 1) = vbNullString Then
                                         TxtDataNo2.Text = vbNullString
                                     Else
@@ -388,7 +388,7 @@ Public Class SubDisp_Set
 
                         End Select
                         TxtDataNo5.Text = SetClm5Para(InRow - 1)
-                        If ComType = 1 Then
+                        If ComType = Hedar.TYPE.ASimate Then
                             ' For ComType 1, the next address starts after the previous block:
                             ' start "100" with count "4" gives "104" before the step below.
                             wx = Val(TxtDataNo5.Text) + Val(SetClm6Para(InRow - 1))
@@ -419,13 +419,13 @@ Public Class SubDisp_Set
                             PLC_Addres_Old = TxtDataNo5.Text
                         End If
                         TxtDataNo5.Text = PLC_Addres1 & Format(PLC_Addres2_No)
-                        If ComType = 1 Then
+                        If ComType = Hedar.TYPE.ASimate Then
                             TxtDataNo6.Text = SetClm6Para(InRow - 1)
                         End If
                     Else
                         Cmb_Dataitem.Visible = False
                         Select Case ComType
-                            Case 2
+                            Case Hedar.TYPE.AnyWire
                                 If MainDisp.DataGridView1.Rows(InRow - 1).Cells(4).Value = vbNullString Then
                                     TxtDataNo2.Text = vbNullString
                                 Else
@@ -441,7 +441,7 @@ Public Class SubDisp_Set
                                 Else
                                     TxtDataNo5.Text = Format(Val(MainDisp.DataGridView1.Rows(InRow - 1).Cells(0).Value) + 1)
                                 End If
-                            Case 3, 4
+                            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                 If MainDisp.DataGridView1.Rows(InRow - 1).Cells(4).Value = vbNullString Then
                                     TxtDataNo2.Text = vbNullString
                                 Else
@@ -471,7 +471,7 @@ Public Class SubDisp_Set
                                 Else
                                     TxtDataNo2.Text = MainDisp.DataGridView1.Rows(InRow - 1).Cells(4).Value
                                 End If
-                                If ComType = 1 Then
+                                If ComType = Hedar.TYPE.ASimate Then
                                     If SetClm6Para(InRow - 1) = vbNullString Then
                                         TxtDataNo6.Text = vbNullString
                                     Else
@@ -493,7 +493,7 @@ Public Class SubDisp_Set
                     Else
                         RORW_No = MRORW_No(InRow)
                         Select Case ComType
-                            Case 3, 4
+                            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                 TxtDataNo3.Enabled = False
                             Case Else
                                 TxtDataNo3.Enabled = True
@@ -512,7 +512,7 @@ Public Class SubDisp_Set
                     Else
                         RORW_No = MRORW_No(InRow)
                         Select Case ComType
-                            Case 3, 4
+                            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                 TxtDataNo3.Enabled = False
                             Case Else
                                 TxtDataNo3.Enabled = True
@@ -548,7 +548,7 @@ Public Class SubDisp_Set
                 End If
                 TxtDataNo5.Text = MainDisp.DataGridView1.Rows(InRow).Cells(0).Value
                 Select Case ComType
-                    Case 2
+                    Case Hedar.TYPE.AnyWire
                         ' For rows after the first, ComType 2 offers the previous row's address
                         ' and unit column stepped by one, not this row's stored values.
                         If InRow = 0 Then
@@ -566,7 +566,7 @@ Public Class SubDisp_Set
                         Else
                             TxtDataNo3.Text = MainDisp.DataGridView1.Rows(InRow).Cells(5).Value
                             Select Case ComType
-                                Case 3, 4
+                                Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                                     TxtDataNo3.Enabled = False
                                 Case Else
                                     TxtDataNo3.Enabled = True
@@ -574,7 +574,7 @@ Public Class SubDisp_Set
                         End If
                 End Select
 
-                If ComType = 1 Then
+                If ComType = Hedar.TYPE.ASimate Then
                     TxtDataNo6.Text = MainDisp.DataGridView1.Rows(InRow).Cells(6).Value
                 End If
         End Select
@@ -637,7 +637,7 @@ L1:
         Dim LastSet As Integer
         With MainDisp.DataGridView1
             Select Case ComType
-                Case 0, 2, 3, 4
+                Case Hedar.TYPE.AB, Hedar.TYPE.AnyWire, Hedar.TYPE.SE, Hedar.TYPE.Contal
                     If .Rows(InRow).Cells(1).Value = "RW" Then
                         .Rows(InRow).Cells(0).Style.BackColor = Color.White
                         .Rows(InRow).Cells(1).Style.BackColor = Color.White
@@ -668,13 +668,13 @@ L1:
                     If .Rows(InRow).Cells(0).Value = vbNullString Then
                         LastSet = 0
                     Else
-                        If ComType = 3 Or ComType = 4 Then
+                        If ComType = Hedar.TYPE.SE Or ComType = Hedar.TYPE.Contal Then
                             LastSet = Val(SetClm5Para(InRow))
                         Else
                             LastSet = Val(.Rows(InRow).Cells(0).Value)
                         End If
                     End If
-                Case 1
+                Case Hedar.TYPE.ASimate
                     Dim Setflg As Integer
 
                     For Setflg = InRow To InRow + (Val(.Rows(InRow).Cells(6).Value) - 1)
@@ -789,7 +789,7 @@ L1:
         ' means unchanged, 1 means the block grows by gxw rows, and 2 means it shrinks by gxw
         ' rows. An old count of 4 and a new count of 7 give result 1 with gxw 3. With an empty
         ' count field, result stays 0.
-        If ARD = 1 And ComType = 1 Then
+        If ARD = 1 And ComType = Hedar.TYPE.ASimate Then
             If TxtDataNo6.Text <> vbNullString Then
 
                 If InRow = 0 Then
@@ -849,7 +849,7 @@ L1:
         ' 65535; other types take up to four hex digits.
         If Modbus_flg = "1" Then
             If Talvilio_flg(InRow) = 0 Then
-                If ComType = 2 Then
+                If ComType = Hedar.TYPE.AnyWire Then
                     i = Val(TxtDataNo2.Text)
                     If (i > 65535) Then
                         MsgBox(My.Resources.Resources.msg080)
@@ -879,7 +879,7 @@ L1:
 
                 End If
             Else
-                If ComType = 2 Then
+                If ComType = Hedar.TYPE.AnyWire Then
                     i = Val(TxtDataNo2.Text)
                     If (i > 65535) Then
                         MsgBox(My.Resources.Resources.msg080)
@@ -905,7 +905,7 @@ L1:
         Else
             ' Without Modbus, only the Talvilio entry (index 0) has its address checked.
             If Cmb_Kiki.SelectedIndex = 0 Then
-                If ComType = 2 Then
+                If ComType = Hedar.TYPE.AnyWire Then
                     i = Val(TxtDataNo2.Text)
                     If (i > 65535) Then
                         MsgBox(My.Resources.Resources.msg080)
@@ -932,7 +932,7 @@ L1:
         ' The channel must be 2 to 255, except on RO rows and for ComType 2. MRORW_No(InRow)
         ' already holds the current selection. A refusal clears the field.
         i = Val(TxtDataNo3.Text)
-        If ComType <> 2 Then
+        If ComType <> Hedar.TYPE.AnyWire Then
             If MRORW_No(InRow) <> 1 Then
                 If ((i < 2) Or (i > 255)) Then
                     MsgBox(My.Resources.Resources.msg081)
@@ -942,7 +942,7 @@ L1:
             End If
         End If
         Select Case ComType
-            Case 3, 4
+            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
             Case Else
                 ' The address is limited to 65535 as read by Val. ComType 3 and 4 skip this check
                 ' because their address comes from TxtSysNo2.
@@ -951,7 +951,7 @@ L1:
                     MsgBox(My.Resources.Resources.msg082)
                     Exit Sub
                 End If
-                If ComType = 2 Then
+                If ComType = Hedar.TYPE.AnyWire Then
                     i = Val(TxtDataNo4.Text)
                     i2 = Val(TxtDataNo2.Text)
                     ' For ComType 2, the three numbers must be at least 500 apart pairwise. 1000,
@@ -1028,7 +1028,7 @@ L1:
         Type_No = Cmb_Kiki.SelectedIndex
         MType_No(InRow) = Type_No
         Select Case ComType
-            Case 0, 1
+            Case Hedar.TYPE.AB, Hedar.TYPE.ASimate
                 ' An empty channel becomes "0" on RO rows and stays empty otherwise.
                 If TxtDataNo3.Text <> "" Then
                     i = Val(TxtDataNo3.Text)
@@ -1048,7 +1048,7 @@ L1:
                 Else
                     Key3 = vbNullString
                 End If
-            Case 3, 4
+            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                 ' The channel for ComType 3 and 4 is always the row number plus 2: row 0 gives "2"
                 ' and row 5 gives "7".
                 If InRow = 0 Then
@@ -1056,7 +1056,7 @@ L1:
                 Else
                     Key3 = Format(InRow + 2)
                 End If
-            Case 2
+            Case Hedar.TYPE.AnyWire
                 Key3 = vbNullString
         End Select
 
@@ -1064,7 +1064,7 @@ L1:
         ' first two characters and the text from the fourth character on: "01_ABC" becomes
         ' "01(ABC)", and "Talvilio" becomes "00(Talvilio)".
         Select Case ComType
-            Case 0, 1
+            Case Hedar.TYPE.AB, Hedar.TYPE.ASimate
                 ' With no unit selected, Key4 and Key45 stay empty and the row is still written.
                 If Cmb_No.SelectedItem <> "" Then
                     If Modbus_flg = "0" Then
@@ -1124,7 +1124,7 @@ L1:
                 MKiki_SubNo(InRow) = Cmb_SubNo.SelectedIndex
             ' ComType 2 has no unit combos. The address in TxtDataNo4 fills the unit column, and
             ' the device is fixed at Talvilio.
-            Case 2
+            Case Hedar.TYPE.AnyWire
                 Key4 = TxtDataNo4.Text
                 Key45 = "00(Talvilio)"
                 Key5 = "00"
@@ -1145,7 +1145,7 @@ L1:
         End Select
 
         Select Case ComType
-            Case 3, 4
+            Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                 If MainDisp.TxtSysNo2.Text = vbNullString Then
                     Key6 = vbNullString
                 Else
@@ -1186,7 +1186,7 @@ L1:
         ' through CInt, so "05" is stored as "5".
         Select Case TxtDataNo6.Text
             Case vbNullString
-                If ComType = 1 Then
+                If ComType = Hedar.TYPE.ASimate Then
                     Key7 = "1"
                 Else
                     Key7 = "0000"
@@ -1203,7 +1203,7 @@ L1:
             MainDisp.DataGridView1.Rows.Add()
             MainDisp.DataGridView1.Rows(InRow).HeaderCell.Value = (InRow + 1).ToString()
         Else
-            If ComType = 1 Then
+            If ComType = Hedar.TYPE.ASimate Then
 
                 ' The column arrays of all 500 rows are copied to the _old arrays before the block
                 ' is resized, so trailing counts can be restored from them afterwards.
@@ -1381,7 +1381,7 @@ L1:
         MainDisp.DataGridView1.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
         MainDisp.DataGridView1.RowHeadersWidth = 50
 
-        If ComType = 1 Then
+        If ComType = Hedar.TYPE.ASimate Then
             i = 1
         Else
             i = 0
@@ -1407,14 +1407,14 @@ L1:
         SetClm5Para(InRow) = Key6
         SetClm6Para(InRow) = Key7
         Select Case ComType
-            Case 0
+            Case Hedar.TYPE.AB
                 MainDisp.DataGridView1.Rows(InRow).Cells(0).Value = SetClm5Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(1).Value = SetClm1Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(2).Value = SetClm4Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(3).Value = SetClm45Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(4).Value = SetClm2Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(5).Value = SetClm3Para(InRow)
-            Case 1
+            Case Hedar.TYPE.ASimate
                 MainDisp.DataGridView1.Rows(InRow).Cells(0).Value = SetClm5Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(1).Value = SetClm1Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(2).Value = SetClm4Para(InRow)
@@ -1477,14 +1477,14 @@ L1:
                         MainDisp.DataGridView1.Rows(i).Cells(0).Value = SetClm5Para(i)
                     Next
                 End If
-            Case 2
+            Case Hedar.TYPE.AnyWire
                 MainDisp.DataGridView1.Rows(InRow).Cells(0).Value = SetClm5Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(1).Value = SetClm1Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(2).Value = SetClm4Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(3).Value = vbNullString
                 MainDisp.DataGridView1.Rows(InRow).Cells(4).Value = SetClm2Para(InRow)
                 MainDisp.DataGridView1.Rows(InRow).Cells(5).Value = vbNullString
-            Case 3
+            Case Hedar.TYPE.SE
                 If SetClm5Para(InRow) = vbNullString Then
                     MainDisp.DataGridView1.Rows(InRow).Cells(0).Value = vbNullString
                 Else
@@ -1529,12 +1529,12 @@ L1:
         MKiki_No(InRow) = Cmb_No.SelectedIndex
         Kiki_SubNo = Cmb_SubNo.SelectedIndex
         MKiki_SubNo(InRow) = Cmb_SubNo.SelectedIndex
-        If ComType = 1 Then
+        If ComType = Hedar.TYPE.ASimate Then
             ' ComboNo is the block's last row, so this keeps its address. With count 1, that is
             ' row InRow itself.
             PLC_Addres_Old = SetClm5Para(ComboNo)
         Else
-            If ComType = 3 Or ComType = 4 Then
+            If ComType = Hedar.TYPE.SE Or ComType = Hedar.TYPE.Contal Then
                 TxtDataNo5.Text = vbNullString
             End If
             PLC_Addres_Old = TxtDataNo5.Text
@@ -1696,7 +1696,7 @@ L1:
                 TxtDataNo3.Enabled = False
             Case Else
                 Select Case ComType
-                    Case 3, 4
+                    Case Hedar.TYPE.SE, Hedar.TYPE.Contal
                         TxtDataNo3.Enabled = False
                     Case Else
                         TxtDataNo3.Enabled = True
