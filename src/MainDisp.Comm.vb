@@ -20,17 +20,17 @@ Partial Public Class MainDisp
         Disp_Rxdata = ""
         For i = 1 To Len(res)
             Select Case Mid(res, i, 1)
-                Case Chr(2)
+                Case Chr(STX)
                     Disp_Rxdata = Disp_Rxdata & "STX"
-                Case Chr(3)
+                Case Chr(ETX)
                     Disp_Rxdata = Disp_Rxdata & "ETX"
-                Case Chr(13)
+                Case Chr(CR)
                     Disp_Rxdata = Disp_Rxdata & "CR"
-                Case Chr(10)
+                Case Chr(LF)
                     Disp_Rxdata = Disp_Rxdata & "LF"
-                Case Chr(6)
+                Case Chr(ACK)
                     Disp_Rxdata = Disp_Rxdata & "ACK"
-                Case Chr(21)
+                Case Chr(NAK)
                     Disp_Rxdata = Disp_Rxdata & "NAK"
                 Case Else
                     Disp_Rxdata = Disp_Rxdata & Mid(res, i, 1)
@@ -46,23 +46,23 @@ Partial Public Class MainDisp
     '      ToolStripMenuItem3_Click ---
     '  IJö:
     '----------------------------------------------------------------------------
-    Public Function Disp_Wxdata(ByRef response_data As String) As String
+    Public Function Disp_Wxdata(ByRef req As String) As String
 
         ' Works like Disp_Rxdata but does not spell out ACK and NAK, so Chr(6) and Chr(21) pass
         ' through unchanged.
         Disp_Wxdata = ""
-        For i = 1 To Len(response_data)
-            Select Case Mid(response_data, i, 1)
-                Case Chr(2)
+        For i = 1 To Len(req)
+            Select Case Mid(req, i, 1)
+                Case Chr(STX)
                     Disp_Wxdata = Disp_Wxdata & "STX"
-                Case Chr(3)
+                Case Chr(ETX)
                     Disp_Wxdata = Disp_Wxdata & "ETX"
-                Case Chr(13)
+                Case Chr(CR)
                     Disp_Wxdata = Disp_Wxdata & "CR"
-                Case Chr(10)
+                Case Chr(LF)
                     Disp_Wxdata = Disp_Wxdata & "LF"
                 Case Else
-                    Disp_Wxdata = Disp_Wxdata & Mid(response_data, i, 1)
+                    Disp_Wxdata = Disp_Wxdata & Mid(req, i, 1)
             End Select
         Next
     End Function
@@ -86,7 +86,6 @@ Partial Public Class MainDisp
     '  ߛl: sendcomm - Gч
     '----------------------------------------------------------------------------
     Public Function Sendcomm(ByVal SystemNo1 As String, ByVal SystemNo2 As String, ByVal SystemNo3 As String, ByVal SystemNo4 As String, ByVal SystemNo5 As String, ByVal retn As Integer) As String
-        Dim sendcomm_r As String = Nothing
         Sendcomm = Nothing
 
 
@@ -100,9 +99,7 @@ Partial Public Class MainDisp
 
         ' DataNo and DataRW are not parameters of Sendcomm, so they must be set before it is
         ' called.
-        sendcomm_r = Comm.RWcomm(DataNo, DataRW, SystemNo1, SystemNo2, SystemNo3, SystemNo4, SystemNo5, retn)
-
-        sendcomm = sendcomm_r
+        Sendcomm = Comm.RWcomm(DataNo, DataRW, SystemNo1, SystemNo2, SystemNo3, SystemNo4, SystemNo5, retn)
 
         Exit Function
 
@@ -132,7 +129,6 @@ Err_Rtn:
     Public Function Sendcomm2(ByVal DataNo As String, ByVal DataNo1 As String, ByVal DataNo2 As String _
                         , ByVal DataNo3 As String, ByVal DataNo4 As String, ByVal DataNo5 As String _
                         , ByVal DataNo6 As String, ByVal retn As Integer) As String
-        Dim sendcomm_r As String = Nothing
         Sendcomm2 = Nothing
 
 
@@ -144,9 +140,7 @@ Err_Rtn:
 
         ' Here DataNo is the parameter, which hides the shared DataNo used by Sendcomm; DataRW
         ' still has to be set beforehand.
-        sendcomm_r = Comm.RWcomm2(DataNo, DataRW, DataNo1, DataNo2, DataNo3, DataNo4, DataNo5, DataNo6, retn)
-
-        sendcomm2 = sendcomm_r
+        Sendcomm2 = Comm.RWcomm2(DataNo, DataRW, DataNo1, DataNo2, DataNo3, DataNo4, DataNo5, DataNo6, retn)
 
         Exit Function
 
@@ -292,12 +286,11 @@ Err_Rtn:
     '  ą ToolStripMenuItem3
     '------------------------------------------------------------------------------------------------------
     Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
-        ' Any error, including one raised inside Insert, ends the handler without a message.
+        ' Any error ends the handler without a message; Insert handles its own.
         On Error GoTo ERR_RTN
         'L[\Ţ
-        Dim resmsg025 As String = My.Resources.Resources.msg025
         Dim str As String
-        str = MsgBox(resmsg025, MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
+        str = MsgBox(My.Resources.Resources.msg025, MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
 
         ' Yes calls Insert with Insert_Selectflg False, and No calls it with Insert_Selectflg
         ' True.
