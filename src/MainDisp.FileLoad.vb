@@ -13,7 +13,7 @@ Partial Public Class MainDisp
     ''' </summary>
     Private Sub FileLoad1(Optional ByVal FileName As String = DataFile)
 
-        Dim RecCount2 As Integer        'ファイル番号
+        Dim FileNumber As Integer        'ファイル番号
         Dim MsgText1 As String            '編集したレコード文字列
 
         Dim i As Integer
@@ -26,17 +26,17 @@ Partial Public Class MainDisp
         ChDrive(My.Application.Info.DirectoryPath)
         ChDir(My.Application.Info.DirectoryPath)
 
-        VB.FileSystem.FileClose(RecCount2)
+        VB.FileSystem.FileClose(FileNumber)
         MsgText1 = ""
 
         'ファイル1（一覧表）読み込み
-        RecCount2 = CStr(VB.FileSystem.FreeFile())
+        FileNumber = VB.FileSystem.FreeFile()
         'ファイルオープン処理
-        VB.FileSystem.FileOpen(RecCount2, FileName, OpenMode.Input)
+        VB.FileSystem.FileOpen(FileNumber, FileName, OpenMode.Input)
         'タイトルの読み込み
-        VB.FileSystem.Input(RecCount2, MsgText1)
+        VB.FileSystem.Input(FileNumber, MsgText1)
         ' The title takes two fields.
-        VB.FileSystem.Input(RecCount2, MsgText1)
+        VB.FileSystem.Input(FileNumber, MsgText1)
 
         ' Header layout: keys 0 to 5 take two fields each, and the first field of each pair is
         ' read and dropped. Keys 6 to 15 take one field each. That makes 22 fields before the
@@ -44,18 +44,18 @@ Partial Public Class MainDisp
         For i = 0 To 15
             Select Case i
                 Case 1 '投光盤No
-                    VB.FileSystem.Input(RecCount2, MsgText1)
-                    VB.FileSystem.Input(RecCount2, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
                     TxtSysNo1.Text = MsgText1
                     System_data1 = MsgText1
                 Case 2 '投光盤No
-                    VB.FileSystem.Input(RecCount2, MsgText1)
-                    VB.FileSystem.Input(RecCount2, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
                     TxtSysNo2.Text = MsgText1
                     System_data2 = MsgText1
                 Case 3 'Modbus 有／無
-                    VB.FileSystem.Input(RecCount2, MsgText1)
-                    VB.FileSystem.Input(RecCount2, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
                     Modbus_flg = MsgText1
                     ' Any Modbus value other than "0" or "1" is stored as "0", which later selects
                     ' Rdb_1.
@@ -67,15 +67,15 @@ Partial Public Class MainDisp
                     End Select
                     System_data3 = Modbus_flg
                 Case 4 '機器名
-                    VB.FileSystem.Input(RecCount2, MsgText1)
-                    VB.FileSystem.Input(RecCount2, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
                     ' The value read for key 4 is discarded, so the device name always starts
                     ' empty.
                     TxtSysNo4.Text = Nothing
                     System_data4 = Nothing
                 Case 5 'Com選択／Contal
-                    VB.FileSystem.Input(RecCount2, MsgText1)
-                    VB.FileSystem.Input(RecCount2, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
                     ' Only "0" to "3" map to a named type. Any other text, including an empty
                     ' field, selects Contal.
                     Select Case MsgText1
@@ -105,10 +105,10 @@ Partial Public Class MainDisp
                     TxtSysNo5.Text = wBuff
                     System_data5 = wBuff
                 Case 6, 7, 8, 9, 10, 11, 12, 13, 14, 15
-                    VB.FileSystem.Input(RecCount2, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
                 Case Else
-                    VB.FileSystem.Input(RecCount2, MsgText1)
-                    VB.FileSystem.Input(RecCount2, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
+                    VB.FileSystem.Input(FileNumber, MsgText1)
             End Select
             Application.DoEvents()
         Next i
@@ -116,45 +116,45 @@ Partial Public Class MainDisp
         i = 0
         ' Each row is nine fields: number (dropped), name, data type, device, device sub, address,
         ' byte/bit, spare-area count and Shinko flag.
-        Do While EOF(RecCount2) = False
+        Do While EOF(FileNumber) = False
             '一覧(No)'
-            VB.FileSystem.Input(RecCount2, MsgText1)
+            VB.FileSystem.Input(FileNumber, MsgText1)
 
             '一覧(0項目名称)'
-            VB.FileSystem.Input(RecCount2, MsgText1)
+            VB.FileSystem.Input(FileNumber, MsgText1)
             SetClm5Para(i) = MsgText1
 
             '一覧(1データタイプ)'
-            VB.FileSystem.Input(RecCount2, MsgText1)
+            VB.FileSystem.Input(FileNumber, MsgText1)
             SetClm1Para(i) = MsgText1
 
             '一覧(2機器)'
-            VB.FileSystem.Input(RecCount2, MsgText1)
+            VB.FileSystem.Input(FileNumber, MsgText1)
             SetClm4Para(i) = MsgText1
 
             '一覧(3機器サブ)'
-            VB.FileSystem.Input(RecCount2, MsgText1)
+            VB.FileSystem.Input(FileNumber, MsgText1)
             SetClm45Para(i) = MsgText1
 
             '一覧(4機器アドレス)'
-            VB.FileSystem.Input(RecCount2, MsgText1)
+            VB.FileSystem.Input(FileNumber, MsgText1)
             SetClm2Para(i) = MsgText1
 
             '一覧(5Byte or  bit)'
-            VB.FileSystem.Input(RecCount2, MsgText1)
+            VB.FileSystem.Input(FileNumber, MsgText1)
             SetClm3Para(i) = MsgText1
 
             ' The spare-area field is always read so the next row stays aligned. Only ASimate
             ' keeps it.
             If Hedar.ComType <> Hedar.TYPE.ASimate Then
-                VB.FileSystem.Input(RecCount2, MsgText1)
+                VB.FileSystem.Input(FileNumber, MsgText1)
                 SetClm6Para(i) = Nothing
             Else
-                VB.FileSystem.Input(RecCount2, MsgText1)
+                VB.FileSystem.Input(FileNumber, MsgText1)
                 SetClm6Para(i) = MsgText1
             End If
 
-            VB.FileSystem.Input(RecCount2, MsgText1)
+            VB.FileSystem.Input(FileNumber, MsgText1)
             Talvilio_flg(i) = Val(MsgText1)
 
             MType_No(i) = 0
@@ -166,7 +166,7 @@ Partial Public Class MainDisp
             Application.DoEvents()
         Loop
         Hedar.Load_flg = False
-        VB.FileSystem.FileClose(RecCount2)
+        VB.FileSystem.FileClose(FileNumber)
 
         LoadDataDisp()
 
@@ -174,7 +174,7 @@ Partial Public Class MainDisp
 Err_:
         VB.MsgBox(My.Resources.msg009, MsgBoxStyle.Critical, My.Resources.msg008)
 
-        VB.FileSystem.FileClose(RecCount2)
+        VB.FileSystem.FileClose(FileNumber)
 
         Hedar.Load_flg = False
         Hedar.Color_Flg = False
@@ -191,7 +191,6 @@ Err_:
         Dim MsgText1 As String = Nothing
         Dim i As Integer
         Dim wData As Integer
-        Dim wClm5Data As String
         Dim wPara As Integer
         Dim Color_Cnt As Integer
 
@@ -235,8 +234,7 @@ Err_:
                             MsgText1 = TxtSysNo2.Text & My.Resources.msg099 & VB.Format$(wPara)
                         Else
                             wPara = Val(TxtSysNo2.Text) + (20 * i)
-                            wClm5Data = VB.Format$(wPara + 19)
-                            MsgText1 = VB.Format$(wPara) & My.Resources.msg099 & wClm5Data
+                            MsgText1 = VB.Format$(wPara) & My.Resources.msg099 & VB.Format$(wPara + 19)
                         End If
                         Hedar.SetClm5Para(i) = MsgText1
                         Me.DataGridView1.Rows(i).Cells(0).Value = MsgText1
@@ -457,9 +455,8 @@ Err_:
 
         '現在の行より上にデータがあるかの検索
         Dim i1 As Integer
-        Dim i2 As Integer
-        Dim i3 As Integer
-        Dim MRORW_No As Integer
+        Dim UpRORW_No As Integer
+        Dim DownRORW_No As Integer
 
         Dim SKENSAKU As Integer
         Dim Iti As Integer
@@ -476,19 +473,18 @@ Err_:
         End If
 
         ' The downward pass always runs to row 499, so the grid must hold 500 rows.
-        i2 = 499 - Hedar.RowNo
-        For i1 = 1 To i2
+        For i1 = 1 To 499 - Hedar.RowNo
             If Me.DataGridView1.Rows(Hedar.RowNo + i1).Cells(2).Value = "RW" Then
-                MRORW_No = 0
+                DownRORW_No = 0
             ElseIf Me.DataGridView1.Rows(Hedar.RowNo + i1).Cells(2).Value = "RO" Then
-                MRORW_No = 1
+                DownRORW_No = 1
             ElseIf Me.DataGridView1.Rows(Hedar.RowNo + i1).Cells(2).Value = "--" Then
-                MRORW_No = 2
+                DownRORW_No = 2
             End If
 
             ' A row whose column 2 holds none of the three values is compared using the level of
             ' the row checked before it.
-            If dataComboBox.SelectedIndex > MRORW_No Then
+            If dataComboBox.SelectedIndex > DownRORW_No Then
                 If dataComboBox.SelectedIndex = 0 Then
                     Me.DataGridView1.Rows(Hedar.RowNo + i1).Cells(2).Value = "RW"
                     ' On ASimate, an RW row has column 1 fixed to "1" and locked. An RO row has it
@@ -521,14 +517,14 @@ Err_:
         '上のデータの検索　→　for から for~downtoに変更
         For i1 = SKENSAKU To Hedar.RowNo
             If Me.DataGridView1.Rows(Hedar.RowNo - i1).Cells(2).Value = "RW" Then
-                i3 = 0
+                UpRORW_No = 0
             ElseIf Me.DataGridView1.Rows(Hedar.RowNo - i1).Cells(2).Value = "RO" Then
-                i3 = 1
+                UpRORW_No = 1
             ElseIf Me.DataGridView1.Rows(Hedar.RowNo - i1).Cells(2).Value = "--" Then
-                i3 = 2
+                UpRORW_No = 2
             End If
 
-            If i3 > dataComboBox.SelectedIndex Then
+            If UpRORW_No > dataComboBox.SelectedIndex Then
                 If dataComboBox.SelectedIndex = 0 Then
                     Me.DataGridView1.Rows(Hedar.RowNo - i1).Cells(2).Value = "RW"
                     If Hedar.ComType = Hedar.TYPE.ASimate Then
