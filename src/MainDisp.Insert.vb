@@ -11,8 +11,7 @@ Partial Public Class MainDisp
         ' error stays updated.
         On Error GoTo SetError
 
-        Dim flg, chk, sumcnt, i, j, ChkCnt, tmp, tmpcnt, cnt As Integer
-        Dim SysCode As String
+        Dim k, chk, sumcnt, i, j, AddCnt, tmp, BlockCnt As Integer
         Dim SetCode As String
 
         ' Snapshot every column into the _old arrays before anything moves. The shift loops below
@@ -88,13 +87,12 @@ Partial Public Class MainDisp
             If SetClm6Para(InRow) = vbNullString Then
                 SetClm6Para(InRow) = SetClm6Para(InRow - 1)
             End If
-            ' tmpcnt is the number of rows inserted as one block. For example, InRow 5 with a
-            ' count of "3" inserts grid rows 5, 6 and 7. A count of 0 makes cnt -1, so the loop
-            ' inserts nothing.
-            tmpcnt = Val(SetClm6Para(InRow))
+            ' BlockCnt is the number of rows inserted as one block. For example, InRow 5 with a
+            ' count of "3" inserts grid rows 5, 6 and 7. A count of 0 makes the end InRow - 1, so
+            ' the loop inserts nothing.
+            BlockCnt = Val(SetClm6Para(InRow))
 
-            cnt = tmpcnt - 1
-            For j = InRow To (InRow + cnt)
+            For j = InRow To (InRow + BlockCnt - 1)
                 DataGridView1.Rows.Insert(j)
                 ' Only the first row of the block is a head showing its address, count and RO/RW
                 ' colour. The other rows copy the head's settings and are locked.
@@ -185,22 +183,22 @@ Partial Public Class MainDisp
             Next
 
             ' Every integer is either above -1 or below 500, so this test always passes and
-            ' Max_Count always grows by tmpcnt.
+            ' Max_Count always grows by BlockCnt.
             If (Max_Count > -1) Or (Max_Count < 500) Then
                 Maxold_Count = Max_Count
-                Max_Count = Max_Count + tmpcnt
+                Max_Count = Max_Count + BlockCnt
             End If
-            ' ChkCnt equals tmpcnt here. After the loop above, j is one past the inserted block
-            ' (InRow + tmpcnt), so the loop below rewrites the next tmpcnt rows with copies of
-            ' that block. For example, with InRow 5 and tmpcnt 3, rows 8 to 10 take the settings
+            ' AddCnt equals BlockCnt here. After the loop above, j is one past the inserted block
+            ' (InRow + BlockCnt), so the loop below rewrites the next BlockCnt rows with copies of
+            ' that block. For example, with InRow 5 and BlockCnt 3, rows 8 to 10 take the settings
             ' of rows 5 to 7.
-            ChkCnt = Max_Count - Maxold_Count
+            AddCnt = Max_Count - Maxold_Count
 
             '_΄²Έ°έΜΉΰΡξήΔΪγΙ
-            For i = j To (j + (ChkCnt - 1))
+            For i = j To (j + (AddCnt - 1))
 
                 '»²έ·ΕΰΡ
-                If (i - ChkCnt) < 0 Then
+                If (i - AddCnt) < 0 Then
                     SetClm1Para(i) = SetClm1Para_old(0)
                     SetClm2Para(i) = SetClm2Para_old(0)
                     SetClm2Paras(i) = SetClm2Paras_old(0)
@@ -212,21 +210,21 @@ Partial Public Class MainDisp
                     SetClm5Para(i) = VB.Format(sumcnt)
                     SetClm6Para(i) = SetClm6Para_old(0)
                 Else
-                    SetClm1Para(i) = SetClm1Para(i - ChkCnt)
-                    SetClm2Para(i) = SetClm2Para(i - ChkCnt)
-                    SetClm2Paras(i) = SetClm2Paras(i - ChkCnt)
-                    SetClm3Para(i) = SetClm3Para(i - ChkCnt)
-                    SetClm4Para(i) = SetClm4Para(i - ChkCnt)
-                    SetClm4Paras(i) = SetClm4Paras(i - ChkCnt)
-                    SetClm45Para(i) = SetClm45Para(i - ChkCnt)
+                    SetClm1Para(i) = SetClm1Para(i - AddCnt)
+                    SetClm2Para(i) = SetClm2Para(i - AddCnt)
+                    SetClm2Paras(i) = SetClm2Paras(i - AddCnt)
+                    SetClm3Para(i) = SetClm3Para(i - AddCnt)
+                    SetClm4Para(i) = SetClm4Para(i - AddCnt)
+                    SetClm4Paras(i) = SetClm4Paras(i - AddCnt)
+                    SetClm45Para(i) = SetClm45Para(i - AddCnt)
                     ' The address is the start number plus the row index. For example, with a
                     ' start of 100, row 8 gets "108".
                     sumcnt = Val(TxtSysNo2.Text) + (i - 0)
                     SetClm5Para(i) = VB.Format(sumcnt)
-                    SetClm6Para(i) = SetClm6Para(i - ChkCnt)
+                    SetClm6Para(i) = SetClm6Para(i - AddCnt)
                 End If
 
-                ' chk counts rows since the last head row. When it reaches tmpcnt the row is drawn
+                ' chk counts rows since the last head row. When it reaches BlockCnt the row is drawn
                 ' as a new head. Rows in between become light-blue, read-only continuation rows.
                 If i = j Then
                     chk = 0
@@ -237,16 +235,16 @@ Partial Public Class MainDisp
                         MRORW_No(i) = 1
                         '20140718
                         '°Τ²Έ°έ
-                        For flg = 0 To 6
-                            DataGridView1.Rows(i).Cells(flg).Style.BackColor = Color.LightGray
-                        Next flg
+                        For k = 0 To 6
+                            DataGridView1.Rows(i).Cells(k).Style.BackColor = Color.LightGray
+                        Next k
                     ElseIf SetClm1Para(i) = "RW" Then
                         SetClm1Para(i) = "RW"
                         MRORW_No(i) = 0
                         'Φ²Έ°έ
-                        For flg = 0 To 6
-                            DataGridView1.Rows(i).Cells(flg).Style.BackColor = Color.White
-                        Next flg
+                        For k = 0 To 6
+                            DataGridView1.Rows(i).Cells(k).Style.BackColor = Color.White
+                        Next k
                     Else
                         SetClm1Para(i) = vbNullString
                         MRORW_No(i) = 0
@@ -254,22 +252,22 @@ Partial Public Class MainDisp
                     DataGridView1.Rows(i).Cells(1).Value = SetClm1Para(i)
                 Else
                     chk = chk + 1
-                    If chk = tmpcnt Then
+                    If chk = BlockCnt Then
                         DataGridView1.Rows(i).Cells(0).Value = SetClm5Para(i)
                         If SetClm1Para(i) = "RO" Then
                             SetClm1Para(i) = "RO"
                             MRORW_No(i) = 1
                             'Τ²Έ°έ
-                            For flg = 0 To 6
-                                DataGridView1.Rows(i).Cells(flg).Style.BackColor = Color.LightGray
-                            Next flg
+                            For k = 0 To 6
+                                DataGridView1.Rows(i).Cells(k).Style.BackColor = Color.LightGray
+                            Next k
                         ElseIf SetClm1Para(i) = "RW" Then
                             SetClm1Para(i) = "RW"
                             MRORW_No(i) = 0
                             'Φ²Έ°έ
-                            For flg = 0 To 6
-                                DataGridView1.Rows(i).Cells(flg).Style.BackColor = Color.White
-                            Next flg
+                            For k = 0 To 6
+                                DataGridView1.Rows(i).Cells(k).Style.BackColor = Color.White
+                            Next k
                         Else
                             SetClm1Para(i) = vbNullString
                             MRORW_No(i) = 0
@@ -292,10 +290,10 @@ Partial Public Class MainDisp
 
                         'Φ²Έ°έ
                         If (SetClm1Para(i)) <> vbNullString Then
-                            For flg = 0 To 6
-                                DataGridView1.Rows(i).Cells(flg).Style.BackColor = Color.LightBlue
-                                DataGridView1.Rows(i).Cells(flg).ReadOnly = True
-                            Next flg
+                            For k = 0 To 6
+                                DataGridView1.Rows(i).Cells(k).Style.BackColor = Color.LightBlue
+                                DataGridView1.Rows(i).Cells(k).ReadOnly = True
+                            Next k
                         End If
                     End If
                 End If
@@ -319,18 +317,18 @@ Partial Public Class MainDisp
 
             '_΄²Έ°έόγΚ±άή΄Μ²έ
             If (i <= Max_Count) Then
-                ' Each remaining row takes the snapshot row tmpcnt places earlier. Only rows past
+                ' Each remaining row takes the snapshot row BlockCnt places earlier. Only rows past
                 ' Maxold_Count, the old end of the table, are repainted.
                 For j = i To Max_Count
-                    SetClm1Para(j) = SetClm1Para_old(j - tmpcnt)
-                    SetClm2Para(j) = SetClm2Para_old(j - tmpcnt)
-                    SetClm2Paras(j) = SetClm2Paras_old(j - tmpcnt)
-                    SetClm3Para(j) = SetClm3Para_old(j - tmpcnt)
-                    SetClm4Para(j) = SetClm4Para_old(j - tmpcnt)
-                    SetClm4Paras(j) = SetClm4Paras_old(j - tmpcnt)
-                    SetClm45Para(j) = SetClm45Para_old(j - tmpcnt)
-                    SetClm5Para(j) = SetClm5Para_old(j - tmpcnt)
-                    SetClm6Para(j) = SetClm6Para_old(j - tmpcnt)
+                    SetClm1Para(j) = SetClm1Para_old(j - BlockCnt)
+                    SetClm2Para(j) = SetClm2Para_old(j - BlockCnt)
+                    SetClm2Paras(j) = SetClm2Paras_old(j - BlockCnt)
+                    SetClm3Para(j) = SetClm3Para_old(j - BlockCnt)
+                    SetClm4Para(j) = SetClm4Para_old(j - BlockCnt)
+                    SetClm4Paras(j) = SetClm4Paras_old(j - BlockCnt)
+                    SetClm45Para(j) = SetClm45Para_old(j - BlockCnt)
+                    SetClm5Para(j) = SetClm5Para_old(j - BlockCnt)
+                    SetClm6Para(j) = SetClm6Para_old(j - BlockCnt)
 
                     If (j > Maxold_Count) Then
                         '_΄Ηήΰ»²
@@ -344,16 +342,16 @@ Partial Public Class MainDisp
                                     SetClm1Para(j) = "RO"
                                     MRORW_No(j) = 1
                                     '0827σΑ±³ΊΫ·
-                                    For flg = 0 To 6
-                                        DataGridView1.Rows(j).Cells(flg).Style.BackColor = Color.LightGray
-                                    Next flg
+                                    For k = 0 To 6
+                                        DataGridView1.Rows(j).Cells(k).Style.BackColor = Color.LightGray
+                                    Next k
                                 ElseIf SetClm1Para(j) = "RW" Then
                                     SetClm1Para(j) = "RW"
                                     MRORW_No(j) = 0
                                     'σΑ±³ΊΫ·
-                                    For flg = 0 To 6
-                                        DataGridView1.Rows(j).Cells(flg).Style.BackColor = Color.White
-                                    Next flg
+                                    For k = 0 To 6
+                                        DataGridView1.Rows(j).Cells(k).Style.BackColor = Color.White
+                                    Next k
                                 Else
                                     SetClm1Para(j) = vbNullString
                                     MRORW_No(j) = 0
@@ -363,22 +361,22 @@ Partial Public Class MainDisp
                         ElseIf SetClm1Para(Maxold_Count) <> vbNullString Then
                             chk = chk + 1
                             '_΄
-                            If chk = tmpcnt Then
+                            If chk = BlockCnt Then
                                 DataGridView1.Rows(j).Cells(0).Value = SetClm5Para(j)
                                 If SetClm1Para(j) = "RO" Then
                                     SetClm1Para(j) = "RO"
                                     MRORW_No(j) = 1
                                     '0827σΑ±³ΊΫ·
-                                    For flg = 0 To 6
-                                        DataGridView1.Rows(j).Cells(flg).Style.BackColor = Color.LightGray
-                                    Next flg
+                                    For k = 0 To 6
+                                        DataGridView1.Rows(j).Cells(k).Style.BackColor = Color.LightGray
+                                    Next k
                                 ElseIf SetClm1Para(j) = "RW" Then
                                     SetClm1Para(j) = "RW"
                                     MRORW_No(j) = 0
                                     'σΑ±³ΊΫ·
-                                    For flg = 0 To 6
-                                        DataGridView1.Rows(j).Cells(flg).Style.BackColor = Color.White
-                                    Next flg
+                                    For k = 0 To 6
+                                        DataGridView1.Rows(j).Cells(k).Style.BackColor = Color.White
+                                    Next k
                                 Else
                                     SetClm1Para(j) = vbNullString
                                     MRORW_No(j) = 0
@@ -399,10 +397,10 @@ Partial Public Class MainDisp
                                 End If
                                 'Φ²Έ°έ
                                 If SetClm1Para(j) <> vbNullString Then
-                                    For flg = 0 To 6
-                                        DataGridView1.Rows(j).Cells(flg).Style.BackColor = Color.LightBlue
-                                        DataGridView1.Rows(j).Cells(flg).ReadOnly = True
-                                    Next flg
+                                    For k = 0 To 6
+                                        DataGridView1.Rows(j).Cells(k).Style.BackColor = Color.LightBlue
+                                        DataGridView1.Rows(j).Cells(k).ReadOnly = True
+                                    Next k
                                 End If
                             End If
 
@@ -496,8 +494,7 @@ Partial Public Class MainDisp
                                 SetCode = TxtSysNo2.Text & My.Resources.msg099 & VB.Format(tmp)
                             Else
                                 tmp = Val(TxtSysNo2.Text) + 20 * j
-                                SysCode = VB.Format(tmp + 19)
-                                SetCode = VB.Format(tmp) & My.Resources.msg099 & SysCode
+                                SetCode = VB.Format(tmp) & My.Resources.msg099 & VB.Format(tmp + 19)
                             End If
                             SetClm5Para(j) = SetCode
                             DataGridView1.Rows(j).Cells(0).Value = SetClm5Para(j)
