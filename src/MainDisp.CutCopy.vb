@@ -14,7 +14,7 @@ Partial Public Class MainDisp
       Dim Response As String
 
       Dim boFirstFlag As Boolean
-      Dim objCell As DataGridViewRow
+      Dim objRow As DataGridViewRow
 
       'Selection (Trim)&&Del開始
       Hedar.StartNo = 0
@@ -24,15 +24,15 @@ Partial Public Class MainDisp
       ' SelectedRows gives the first row as EndNo and the last one enumerated as StartNo. A
       ' selection enumerated 5, 4, 3 yields EndNo 5 and StartNo 3. Outside ComType 1 a single
       ' selected row leaves StartNo at 0.
-      For Each objCell In DataGridView1.SelectedRows
+      For Each objRow In DataGridView1.SelectedRows
          If boFirstFlag = False Then
-            Hedar.EndNo = objCell.Index
+            Hedar.EndNo = objRow.Index
             If Hedar.ComType = Hedar.TYPE.ASimate Then
-               Hedar.StartNo = objCell.Index
+               Hedar.StartNo = objRow.Index
             End If
             boFirstFlag = True
          Else
-            Hedar.StartNo = objCell.Index
+            Hedar.StartNo = objRow.Index
          End If
 
       Next
@@ -120,7 +120,7 @@ Partial Public Class MainDisp
             Msg = My.Resources.msg066
             Response = MsgBox(Msg, MsgBoxStyle.Question + MsgBoxStyle.YesNo)
             ' 6 is MsgBoxResult.Yes.
-            If Response = 6 Then
+            If Response = vbYes Then
 
                If DataGridView1.Rows.Count <= 0 Then
                   MsgBox(My.Resources.errmsg001)
@@ -183,8 +183,7 @@ Partial Public Class MainDisp
                   If Hedar.DataItem_No < 0 Then
                      Hedar.DataItem_No = 0
                   End If
-                  ' This is just the text length; Val of Length.ToString gives the same number.
-                  tmp_addres_cnt = Val(SubDisp_Set.TxtDataNo5.Text.Length.ToString)
+                  tmp_addres_cnt = SubDisp_Set.TxtDataNo5.Text.Length
                   Hedar.PLC_Addres1 = Nothing
                   Hedar.PLC_Addres2 = Nothing
                   If tmp_addres_cnt <> 0 Then
@@ -291,7 +290,6 @@ Partial Public Class MainDisp
    Private Sub Data_Del()
       Dim addres_cnt As Integer
       Dim for_cnt As Integer
-      Dim SelRows As Short
       Dim ExRows As Boolean
 
       Dim Msg As String
@@ -301,7 +299,7 @@ Partial Public Class MainDisp
 
       Msg = My.Resources.msg066
       Response = MsgBox(Msg, MsgBoxStyle.Question + MsgBoxStyle.YesNo)
-      If Response = 6 Then
+      If Response = vbYes Then
 
          If DataGridView1.Rows.Count <= 0 Then
             MsgBox(My.Resources.errmsg001)
@@ -321,8 +319,7 @@ Partial Public Class MainDisp
             ' For a single row, the block is the Val(SetClm6Para) rows starting at StartNo.
             ' StartNo 5 with "4" covers rows 5 to 8. Val returns a Double here, which is narrowed
             ' into a Short.
-            SelRows = Val(Hedar.SetClm6Para(Hedar.InRow))
-            Hedar.SelectClm = SelRows
+            Hedar.SelectClm = Val(Hedar.SetClm6Para(Hedar.InRow))
 
             Hedar.EndNo = Hedar.StartNo + (Hedar.SelectClm - 1)
          End If
@@ -472,20 +469,20 @@ Partial Public Class MainDisp
       Dim addres_cnt As Short
 
       Dim boFirstFlag As Boolean
-      Dim objCell As DataGridViewRow
+      Dim objRow As DataGridViewRow
 
       'Selection (Trim)&&Copy開始
       Hedar.StartNo = 0
       Hedar.EndNo = 0
       Hedar.BackupNo = 0
       boFirstFlag = False
-      For Each objCell In DataGridView1.SelectedRows
+      For Each objRow In DataGridView1.SelectedRows
          If boFirstFlag = False Then
-            Hedar.EndNo = objCell.Index
-            Hedar.StartNo = objCell.Index
+            Hedar.EndNo = objRow.Index
+            Hedar.StartNo = objRow.Index
             boFirstFlag = True
          Else
-            Hedar.StartNo = objCell.Index
+            Hedar.StartNo = objRow.Index
          End If
 
       Next
