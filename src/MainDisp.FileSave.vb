@@ -283,7 +283,7 @@ ErrEndPro:
 
         Dim i As Integer
         Dim setClmNum As Integer
-        Dim setClmNum2 As Integer
+        Dim lastRowNo As Integer
 
         Dim clm1 As New DataGridViewTextBoxColumn
         Dim clm2 As New DataGridViewTextBoxColumn
@@ -406,13 +406,13 @@ ErrEndPro:
                                         ' TextBox1 holds a row count, so a value of N creates rows
                                         ' 0 to N-1. A value of 0 or non-numeric text gives -1, so
                                         ' no rows are added and Max_Count becomes -1.
-                                        setClmNum2 = CInt(Val(TextBox1.Text) - 1)
+                                        lastRowNo = CInt(Val(TextBox1.Text) - 1)
                                     Else
                                         ' With TextBox1 empty, rows 0 to 499 are created, which is
                                         ' 500 rows.
-                                        setClmNum2 = 499
+                                        lastRowNo = 499
                                     End If
-                                    For i = 0 To setClmNum2                     'Max_Count 59 -> 63 Mod 2013.09.10
+                                    For i = 0 To lastRowNo                     'Max_Count 59 -> 63 Mod 2013.09.10
                                         DataGridView1.Rows.Add()
                                         .Rows(i).HeaderCell.Value = (i + 1).ToString
                                         ' Column 0 gets consecutive numbers starting at TxtSysNo2.
@@ -424,7 +424,7 @@ ErrEndPro:
                                     ' Max_Count is overwritten to the last row index created here,
                                     ' so later loops over 0 To Max_Count, such as the backup save,
                                     ' stay inside the grid.
-                                    Max_Count = setClmNum2
+                                    Max_Count = lastRowNo
                                 Case Else
                                     For i = 0 To Max_Count                      'Max_Count 59 -> 63 Mod 2013.09.10
                                         DataGridView1.Rows.Add()

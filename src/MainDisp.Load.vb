@@ -13,9 +13,9 @@ Partial Public Class MainDisp
     ''' <remarks></remarks>
     Private Sub MainDisp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Any runtime error in this handler jumps to Err_Renamed, which shows it and resumes at the
-        ' statement after the failing one. A failed step is skipped and loading continues.
-        On Error GoTo Err_Renamed
+        ' Any runtime error in this handler jumps to Err_MainDisp_Load, which shows it and resumes
+        ' at the statement after the failing one. A failed step is skipped and loading continues.
+        On Error GoTo Err_MainDisp_Load
 
         '初期値
         monitorEnd = False
@@ -194,7 +194,7 @@ Partial Public Class MainDisp
         CommState = 0 '状態はOFFLINE状態
         ' This keeps the normal path from falling into the error handler.
         Exit Sub
-Err_Renamed:
+Err_MainDisp_Load:
         ' The error is shown, and execution continues after the statement that raised it.
         MsgBox(Err.Description, MsgBoxStyle.Critical, My.Resources.msg048)
         Resume Next

@@ -6,15 +6,15 @@ Partial Public Class MainDisp
     Inherits Form
 
     Private Sub Btn_Next_Click(sender As Object, e As EventArgs) Handles Btn_Next.Click
-        ' Any runtime error from here on jumps to Ermsg, which resumes at the next statement. A
-        ' failing statement, such as a Rows(i) index past the last row the grid holds, is skipped
-        ' and the rest of the method still runs. No error stops the page change or reaches the
-        ' user.
-        On Error GoTo Ermsg
+        ' Any runtime error from here on jumps to Err_Btn_Next_Click, which resumes at the next
+        ' statement. A failing statement, such as a Rows(i) index past the last row the grid
+        ' holds, is skipped and the rest of the method still runs. No error stops the page change
+        ' or reaches the user.
+        On Error GoTo Err_Btn_Next_Click
         Dim StrText1 As String = Nothing
         Dim StrText2 As String = Nothing
-        Dim StrSheet21 As String
-        Dim iNum As Double
+        Dim PLC_data_name As String
+        Dim Max_point As Double
         Dim FF As Integer
 
         ' Pages up to and including the next one are shown first, so the next index exists to
@@ -148,7 +148,7 @@ Partial Public Class MainDisp
                 'Libel Line3
             Case 3
                 'DataGrid作成
-                iNum = Val(TextBox1.Text)
+                Max_point = Val(TextBox1.Text)
                 ' In Visual Basic, comparing a string with Nothing is the same as comparing it
                 ' with an empty string, so this catches an empty box.
                 If TxtSysNo1.Text = Nothing Then
@@ -165,13 +165,13 @@ Partial Public Class MainDisp
                     MsgBox(My.Resources.msg108)
                     Exit Sub
                 End If
-                ' iNum is 0 when TextBox1 is empty or holds text Val cannot read. Values over 500
+                ' Max_point is 0 when TextBox1 is empty or holds text Val cannot read. Values over 500
                 ' and values below 0 are both reset to 500. Processing continues, and the row count
                 ' further down is read again from TextBox1.Text.
-                If iNum > 500 Then
+                If Max_point > 500 Then
                     MsgBox(My.Resources.msg018)
                     TextBox1.Text = "500"
-                ElseIf iNum < 0 Then
+                ElseIf Max_point < 0 Then
                     MsgBox(My.Resources.msg079)
                     TextBox1.Text = "500"
                 End If
@@ -307,7 +307,7 @@ Partial Public Class MainDisp
                                         ' The full stored range text is kept because the next line
                                         ' cuts it to four characters for the comparison. If the
                                         ' address has not changed, that text is written back.
-                                        StrSheet21 = Hedar.SetClm5Para(0)
+                                        PLC_data_name = Hedar.SetClm5Para(0)
                                         ' Stored ranges have the form "start<msg099>end", so only
                                         ' their first four characters are compared. A match
                                         ' therefore needs TxtSysNo2 to be four characters long.
@@ -339,7 +339,7 @@ Partial Public Class MainDisp
                                                 End If
                                             Next
                                         Else
-                                            Hedar.SetClm5Para(0) = StrSheet21
+                                            Hedar.SetClm5Para(0) = PLC_data_name
                                         End If
                                 End Select
                             Else
@@ -957,7 +957,7 @@ Partial Public Class MainDisp
         ' Exit Sub keeps the normal path out of the handler, because Resume is valid only while an
         ' error is being handled.
         Exit Sub
-Ermsg:
+Err_Btn_Next_Click:
         ' Execution continues at the statement after the one that failed. Later steps therefore
         ' run with whatever the skipped statement left unset, for example a variable keeping its
         ' previous value.

@@ -316,7 +316,7 @@ Partial Public Class MainDisp
 
 
     End Sub
-    Private Sub ExitEToolStripMenuItem_Click(ByVal sender As System.Object, _
+    Private Sub Menu_Exit_Click(ByVal sender As System.Object, _
        ByVal e As System.EventArgs) Handles Menu_Exit.Click
 
         Me.Close()

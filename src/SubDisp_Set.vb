@@ -8,7 +8,7 @@ Public Class SubDisp_Set
 
     Public Sub New()
         InitializeComponent()
-        AddHandler Cmb_Kiki.SelectedIndexChanged, AddressOf Cmb_Kiki_SelectedIndexChanged_1
+        AddHandler Cmb_Kiki.SelectedIndexChanged, AddressOf Cmb_Kiki_SelectedIndexChanged
     End Sub
 
     ''' <summary>
@@ -622,7 +622,7 @@ L1:
     ''' <summary>
     ''' Enter or l applies the entry; other keys are left to the combo.
     ''' </summary>
-    Private Sub CmbSet_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CmbDataNo1.KeyPress
+    Private Sub CmbDataNo1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CmbDataNo1.KeyPress
         Select Case e.KeyChar
             Case CChar(ChrW(Keys.Enter)), "l"c
                 SetData()
@@ -675,61 +675,61 @@ L1:
                         End If
                     End If
                 Case Hedar.TYPE.ASimate
-                    Dim Setflg As Integer
+                    Dim SetRow As Integer
 
-                    For Setflg = InRow To InRow + (Val(.Rows(InRow).Cells(6).Value) - 1)
-                        If .Rows(Setflg).Cells(1).Value = "RW" Then
-                            .Rows(Setflg).Cells(0).Style.BackColor = Color.White
-                            .Rows(Setflg).Cells(1).Style.BackColor = Color.White
-                            .Rows(Setflg).Cells(2).Style.BackColor = Color.White
-                            .Rows(Setflg).Cells(3).Style.BackColor = Color.White
-                            .Rows(Setflg).Cells(4).Style.BackColor = Color.White
-                            .Rows(Setflg).Cells(5).Style.BackColor = Color.White
-                            .Rows(Setflg).Cells(6).Style.BackColor = Color.White
-                        ElseIf .Rows(Setflg).Cells(1).Value = "RO" Then
-                            .Rows(Setflg).Cells(0).Style.BackColor = Color.LightGray
-                            .Rows(Setflg).Cells(1).Style.BackColor = Color.LightGray
-                            .Rows(Setflg).Cells(2).Style.BackColor = Color.LightGray
-                            .Rows(Setflg).Cells(3).Style.BackColor = Color.LightGray
-                            .Rows(Setflg).Cells(4).Style.BackColor = Color.LightGray
-                            .Rows(Setflg).Cells(5).Style.BackColor = Color.LightGray
-                            .Rows(Setflg).Cells(6).Style.BackColor = Color.LightGray
-                        ElseIf .Rows(Setflg).Cells(1).Value = "--" Then
-                            .Rows(Setflg).Cells(0).Value = vbNullString
-                            .Rows(Setflg).Cells(1).Value = vbNullString
-                            .Rows(Setflg).Cells(2).Value = vbNullString
-                            .Rows(Setflg).Cells(3).Value = vbNullString
-                            .Rows(Setflg).Cells(4).Value = vbNullString
-                            .Rows(Setflg).Cells(5).Value = vbNullString
-                            .Rows(Setflg).Cells(6).Value = vbNullString
+                    For SetRow = InRow To InRow + (Val(.Rows(InRow).Cells(6).Value) - 1)
+                        If .Rows(SetRow).Cells(1).Value = "RW" Then
+                            .Rows(SetRow).Cells(0).Style.BackColor = Color.White
+                            .Rows(SetRow).Cells(1).Style.BackColor = Color.White
+                            .Rows(SetRow).Cells(2).Style.BackColor = Color.White
+                            .Rows(SetRow).Cells(3).Style.BackColor = Color.White
+                            .Rows(SetRow).Cells(4).Style.BackColor = Color.White
+                            .Rows(SetRow).Cells(5).Style.BackColor = Color.White
+                            .Rows(SetRow).Cells(6).Style.BackColor = Color.White
+                        ElseIf .Rows(SetRow).Cells(1).Value = "RO" Then
+                            .Rows(SetRow).Cells(0).Style.BackColor = Color.LightGray
+                            .Rows(SetRow).Cells(1).Style.BackColor = Color.LightGray
+                            .Rows(SetRow).Cells(2).Style.BackColor = Color.LightGray
+                            .Rows(SetRow).Cells(3).Style.BackColor = Color.LightGray
+                            .Rows(SetRow).Cells(4).Style.BackColor = Color.LightGray
+                            .Rows(SetRow).Cells(5).Style.BackColor = Color.LightGray
+                            .Rows(SetRow).Cells(6).Style.BackColor = Color.LightGray
+                        ElseIf .Rows(SetRow).Cells(1).Value = "--" Then
+                            .Rows(SetRow).Cells(0).Value = vbNullString
+                            .Rows(SetRow).Cells(1).Value = vbNullString
+                            .Rows(SetRow).Cells(2).Value = vbNullString
+                            .Rows(SetRow).Cells(3).Value = vbNullString
+                            .Rows(SetRow).Cells(4).Value = vbNullString
+                            .Rows(SetRow).Cells(5).Value = vbNullString
+                            .Rows(SetRow).Cells(6).Value = vbNullString
                         Else
-                            .Rows(Setflg).Cells(0).ReadOnly = True
-                            .Rows(Setflg).Cells(1).ReadOnly = True
-                            .Rows(Setflg).Cells(2).ReadOnly = True
-                            .Rows(Setflg).Cells(3).ReadOnly = True
-                            .Rows(Setflg).Cells(4).ReadOnly = True
-                            .Rows(Setflg).Cells(5).ReadOnly = True
-                            .Rows(Setflg).Cells(6).ReadOnly = True
-                            .Rows(Setflg).Cells(0).Style.BackColor = Color.LightBlue
-                            .Rows(Setflg).Cells(1).Style.BackColor = Color.LightBlue
-                            .Rows(Setflg).Cells(2).Style.BackColor = Color.LightBlue
-                            .Rows(Setflg).Cells(3).Style.BackColor = Color.LightBlue
-                            .Rows(Setflg).Cells(4).Style.BackColor = Color.LightBlue
-                            .Rows(Setflg).Cells(5).Style.BackColor = Color.LightBlue
-                            .Rows(Setflg).Cells(6).Style.BackColor = Color.LightBlue
+                            .Rows(SetRow).Cells(0).ReadOnly = True
+                            .Rows(SetRow).Cells(1).ReadOnly = True
+                            .Rows(SetRow).Cells(2).ReadOnly = True
+                            .Rows(SetRow).Cells(3).ReadOnly = True
+                            .Rows(SetRow).Cells(4).ReadOnly = True
+                            .Rows(SetRow).Cells(5).ReadOnly = True
+                            .Rows(SetRow).Cells(6).ReadOnly = True
+                            .Rows(SetRow).Cells(0).Style.BackColor = Color.LightBlue
+                            .Rows(SetRow).Cells(1).Style.BackColor = Color.LightBlue
+                            .Rows(SetRow).Cells(2).Style.BackColor = Color.LightBlue
+                            .Rows(SetRow).Cells(3).Style.BackColor = Color.LightBlue
+                            .Rows(SetRow).Cells(4).Style.BackColor = Color.LightBlue
+                            .Rows(SetRow).Cells(5).Style.BackColor = Color.LightBlue
+                            .Rows(SetRow).Cells(6).Style.BackColor = Color.LightBlue
                         End If
 
-                        If .Rows(Setflg).Cells(0).Value = vbNullString Then
+                        If .Rows(SetRow).Cells(0).Value = vbNullString Then
                             LastSet = 0
                         Else
-                            LastSet = Val(.Rows(InRow).Cells(0).Value) + Setflg
+                            LastSet = Val(.Rows(InRow).Cells(0).Value) + SetRow
                         End If
                     Next
                     ' Max_Count grows to the block's last index when the block runs past it. InRow
-                    ' 10 with count 5 covers rows 10 to 14; the loop ends with Setflg 15, and
+                    ' 10 with count 5 covers rows 10 to 14; the loop ends with SetRow 15, and
                     ' Max_Count becomes 14.
                     If (InRow + (Val(.Rows(InRow).Cells(6).Value) - 1)) > Max_Count Then
-                        Max_Count = Setflg - 1
+                        Max_Count = SetRow - 1
                         If StartPara = 1 Then
                             Max_Count2 = Max_Count
                         End If
@@ -1642,7 +1642,7 @@ L1:
     ''' Entry 0 (Talvilio), or no entry, hides the data item combo. A device entry fills it with the
     ''' lines of its file in the Device folder and shows it while protocol 1 is chosen.
     ''' </summary>
-    Private Sub Cmb_Kiki_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cmb_Kiki_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim fnm As String
         Dim Fno, Cnt, i As Integer
 
