@@ -154,13 +154,13 @@ Partial Public Class MainDisp
                 If TxtSysNo1.Text = Nothing Then
                     ' Each refusal hides the page that was just revealed and goes back to page
                     ' oldi. The user stays on the current page with their input unchanged.
-                    _tabPageManager.ChangeTabPageVisible((oldi + 1), False)
+                    _tabPageManager.ChangeTabPageVisible(oldi + 1, False)
                     TabControl1.SelectTab(oldi)
                     MsgBox(My.Resources.msg107)
                     Exit Sub
                 End If
                 If TxtSysNo2.Text = Nothing Then
-                    _tabPageManager.ChangeTabPageVisible((oldi + 1), False)
+                    _tabPageManager.ChangeTabPageVisible(oldi + 1, False)
                     TabControl1.SelectTab(oldi)
                     MsgBox(My.Resources.msg108)
                     Exit Sub
@@ -184,14 +184,14 @@ Partial Public Class MainDisp
                 ' TxtSysNo1 and TxtSysNo2 are read with Val, so text that is not a number counts
                 ' as 0. Two such values are equal and are refused here.
                 If Siyou_Data1 = Siyou_Data2 Then
-                    _tabPageManager.ChangeTabPageVisible((oldi + 1), False)
+                    _tabPageManager.ChangeTabPageVisible(oldi + 1, False)
                     TabControl1.SelectTab(oldi)
                     MsgBox(My.Resources.msg118)
                     Exit Sub
                 ElseIf Siyou_Data1 < Siyou_Data2 Then
                     Siyou_Data1 = Siyou_Data2 - Siyou_Data1
                     If Siyou_Data1 <= 2 Then
-                        _tabPageManager.ChangeTabPageVisible((oldi + 1), False)
+                        _tabPageManager.ChangeTabPageVisible(oldi + 1, False)
                         TabControl1.SelectTab(oldi)
                         MsgBox(My.Resources.msg116)
                         Exit Sub
@@ -202,7 +202,7 @@ Partial Public Class MainDisp
                     ' Siyou_Data1 holds only the gap after this and is reused as scratch below.
                     Siyou_Data1 = Siyou_Data1 - Siyou_Data2
                     If Siyou_Data1 < 500 Then
-                        _tabPageManager.ChangeTabPageVisible((oldi + 1), False)
+                        _tabPageManager.ChangeTabPageVisible(oldi + 1, False)
                         TabControl1.SelectTab(oldi)
                         MsgBox(My.Resources.msg117)
                         Exit Sub

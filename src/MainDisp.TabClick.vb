@@ -17,8 +17,6 @@ Partial Public Class MainDisp
         If Hedar.Transmission_flg = True Then Exit Sub
 
         Dim Sheet_No As Integer '現在の選択されているシートの位置
-        Dim WK1_data As String
-        Dim WK_ad As String
         Dim WK_S As String
         Dim r As Integer '行
         Dim PLC_data_name As String
@@ -401,8 +399,7 @@ Partial Public Class MainDisp
                                                         WK_S = TxtSysNo2.Text & My.Resources.msg099 & Format(SN0, "")
                                                     Else
                                                         SN0 = Val(TxtSysNo2.Text) + 20 * r
-                                                        WK_ad = Format(SN0 + 19, "")
-                                                        WK_S = Format(SN0, "") & My.Resources.msg099 & WK_ad
+                                                        WK_S = Format(SN0, "") & My.Resources.msg099 & Format(SN0 + 19, "")
                                                     End If
                                                     Hedar.SetClm5Para(r) = WK_S
                                                     DataGridView1.Rows(r).Cells(0).Value = Hedar.SetClm5Para(r)
@@ -473,8 +470,7 @@ Partial Public Class MainDisp
                                                     WK_S = TxtSysNo2.Text & My.Resources.msg099 & Format(SN0, "")
                                                 Else
                                                     SN0 = Val(TxtSysNo2.Text) + 20 * r
-                                                    WK_ad = Format(SN0 + 19, "")
-                                                    WK_S = Format(SN0, "") & My.Resources.msg099 & WK_ad
+                                                    WK_S = Format(SN0, "") & My.Resources.msg099 & Format(SN0 + 19, "")
                                                 End If
                                                 Hedar.SetClm5Para(r) = WK_S
                                                 DataGridView1.Rows(r).Cells(0).Value = Hedar.SetClm5Para(r)
@@ -536,8 +532,7 @@ Partial Public Class MainDisp
                                                 ' WK_data2 counts the head row as 1.
                                                 If Hedar.Color_Flg = False Then
                                                     DataGridView1.Rows(r).Cells(6).Value = Hedar.SetClm6Para(r)
-                                                    WK1_data = Hedar.SetClm6Para(r)
-                                                    WK_data1 = Val(WK1_data)
+                                                    WK_data1 = Val(Hedar.SetClm6Para(r))
                                                     WK_data2 = 0
                                                     If WK_data1 <= 1 Then
                                                         Hedar.Color_Flg = False
@@ -660,8 +655,7 @@ Partial Public Class MainDisp
                                     If Hedar.ComType = Hedar.TYPE.ASimate Then
                                         If Hedar.Color_Flg = False Then
                                             DataGridView1.Rows(r).Cells(6).Value = Hedar.SetClm6Para(r)
-                                            WK1_data = Hedar.SetClm6Para(r)
-                                            WK_data1 = Val(WK1_data)
+                                            WK_data1 = Val(Hedar.SetClm6Para(r))
                                             WK_data2 = 0
                                             If WK_data1 <= 1 Then
                                                 Hedar.Color_Flg = False
@@ -749,8 +743,7 @@ Partial Public Class MainDisp
                                                 WK_S = TxtSysNo2.Text & My.Resources.msg099 & Format(SN0, "")
                                             Else
                                                 SN0 = Val(TxtSysNo2.Text) + 20 * r
-                                                WK_ad = Format(SN0 + 19, "")
-                                                WK_S = Format(SN0, "") & My.Resources.msg099 & WK_ad
+                                                WK_S = Format(SN0, "") & My.Resources.msg099 & Format(SN0 + 19, "")
                                             End If
                                             Hedar.SetClm5Para(r) = WK_S
                                             DataGridView1.Rows(r).Cells(0).Value = Hedar.SetClm5Para(r)
@@ -820,8 +813,7 @@ Partial Public Class MainDisp
                                                 WK_S = TxtSysNo2.Text & My.Resources.msg099 & Format(SN0, "")
                                             Else
                                                 SN0 = Val(TxtSysNo2.Text) + 20 * r
-                                                WK_ad = Format(SN0 + 19, "")
-                                                WK_S = Format(SN0, "") & My.Resources.msg099 & WK_ad
+                                                WK_S = Format(SN0, "") & My.Resources.msg099 & Format(SN0 + 19, "")
                                             End If
                                             Hedar.SetClm5Para(r) = WK_S
                                             DataGridView1.Rows(r).Cells(0).Value = Hedar.SetClm5Para(r)
@@ -904,8 +896,7 @@ Partial Public Class MainDisp
                                             If Hedar.ComType = Hedar.TYPE.ASimate Then
                                                 If Hedar.Color_Flg = False Then
                                                     DataGridView1.Rows(r).Cells(6).Value = Hedar.SetClm6Para(r)
-                                                    WK1_data = Hedar.SetClm6Para(r)
-                                                    WK_data1 = Val(WK1_data)
+                                                    WK_data1 = Val(Hedar.SetClm6Para(r))
                                                     WK_data2 = 0
                                                     If WK_data1 <= 1 Then
                                                         Hedar.Color_Flg = False
@@ -964,8 +955,7 @@ Partial Public Class MainDisp
                                                 WK_S = TxtSysNo2.Text & My.Resources.msg099 & Format(SN0, "")
                                             Else
                                                 SN0 = Val(TxtSysNo2.Text) + 20 * r
-                                                WK_ad = Format(SN0 + 19, "")
-                                                WK_S = Format(SN0, "") & My.Resources.msg099 & WK_ad
+                                                WK_S = Format(SN0, "") & My.Resources.msg099 & Format(SN0 + 19, "")
                                             End If
                                             Hedar.SetClm5Para(r) = WK_S
                                         End If
@@ -1015,8 +1005,7 @@ Partial Public Class MainDisp
                                                 WK_S = TxtSysNo2.Text & My.Resources.msg099 & Format(SN0, "")
                                             Else
                                                 SN0 = Val(TxtSysNo2.Text) + 20 * r
-                                                WK_ad = Format(SN0 + 19, "")
-                                                WK_S = Format(SN0, "") & My.Resources.msg099 & WK_ad
+                                                WK_S = Format(SN0, "") & My.Resources.msg099 & Format(SN0 + 19, "")
                                             End If
                                             Hedar.SetClm5Para(r) = WK_S
                                             DataGridView1.Rows(r).Cells(0).Value = Hedar.SetClm5Para(r)
@@ -1050,8 +1039,7 @@ Partial Public Class MainDisp
                                                 WK_S = TxtSysNo2.Text & My.Resources.msg099 & Format(SN0, "")
                                             Else
                                                 SN0 = Val(TxtSysNo2.Text) + 20 * r
-                                                WK_ad = Format(SN0 + 19, "")
-                                                WK_S = Format(SN0, "") & My.Resources.msg099 & WK_ad
+                                                WK_S = Format(SN0, "") & My.Resources.msg099 & Format(SN0 + 19, "")
                                             End If
                                             Hedar.SetClm5Para(r) = WK_S
                                         End If
