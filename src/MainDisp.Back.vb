@@ -6,9 +6,7 @@ Partial Public Class MainDisp
     ''' Steps the wizard back one tab, then sets button visibility from the newly selected index.
     ''' </summary>
     Private Sub Btn_Back_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Back.Click
-        Dim index As Integer
-        index = TabControl1.SelectedIndex
-        TabControl1.SelectTab(index - 1)
+        TabControl1.SelectTab(TabControl1.SelectedIndex - 1)
 
         ' Reads SelectedIndex again after SelectTab, so visibility matches the page now shown.
         Select Case TabControl1.SelectedIndex

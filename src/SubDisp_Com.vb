@@ -24,9 +24,8 @@ Public Class SubDisp_Com
         Next i
         Dim wk As String
         Hedar.Port = Hedar.Comm.Port
-        Dim len As Short = Hedar.Port.Length
         ' Lengths 4 and 5 take one or two digits from position 4. Longer names take up to three.
-        Select Case len
+        Select Case Hedar.Port.Length
             Case 4
                 wk = Mid(Hedar.Port, 4, 1)
             Case 5
@@ -47,7 +46,7 @@ Public Class SubDisp_Com
             Hedar.Comopenflg = False
             Hedar.Comm.PortClose()
         End If
-        Hedar.Port = CStr((ComboBox1.SelectedItem))
+        Hedar.Port = CStr(ComboBox1.SelectedItem)
         Hedar.Comm.Port = Hedar.Port                                                                                        '通信ポート
         SaveSetting(REGNAME1, REGNAME2, "Port", Hedar.Port)                                                     'レジストリに保存
         ' Port_Check is saved as currently held, from the last check of this port or from the
@@ -103,11 +102,11 @@ Public Class SubDisp_Com
             Hedar.Comm.PortClose()
         End If
         ' Another port has not been checked yet.
-        If Hedar.Port <> CStr((ComboBox1.SelectedItem)) Then
+        If Hedar.Port <> CStr(ComboBox1.SelectedItem) Then
             Hedar.Port_Check = ""
             Lbl_Check.Text = ""
         End If
-        Hedar.Port = CStr((ComboBox1.SelectedItem))
+        Hedar.Port = CStr(ComboBox1.SelectedItem)
         Hedar.Comm.Port = Hedar.Port                                                                                        '通信ポート
         SaveSetting(REGNAME1, REGNAME2, "Port", Hedar.Port)                                                     'レジストリに保存
         Hedar.Comm.ComMsgCheck = True

@@ -16,18 +16,15 @@ Public Class SubDisp_Set
     ''' mode) or from row InRow (edit mode).
     ''' </summary>
     Private Sub SubDisp_Set_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim SetPara As String
-        Dim maxcnt As String
+        Dim KikiName As String
         Dim ustr As String
-        Dim ustr2 As String
         Dim i, wx As Integer
-        Dim IniDir As String = My.Application.Info.DirectoryPath & "\Device"
-        Dim dirinfo As New System.IO.DirectoryInfo(IniDir)
+        Dim dirinfo As New System.IO.DirectoryInfo(My.Application.Info.DirectoryPath & "\Device")
         Dim Fi As FileInfo
 
-        ' Any runtime error during setup jumps to L1, which resumes at the next statement. A bad
-        ' stored index leaves that field unset instead of stopping the dialog.
-        On Error GoTo L1
+        ' Any runtime error during setup jumps to Err_SubDisp_Set_Load, which resumes at the next
+        ' statement. A bad stored index leaves that field unset instead of stopping the dialog.
+        On Error GoTo Err_SubDisp_Set_Load
         ' The current drive and folder are set to the application folder so relative file names,
         ' such as one passed to CntRec, resolve there.
         ChDrive(My.Application.Info.DirectoryPath)
@@ -38,10 +35,7 @@ Public Class SubDisp_Set
         Kiki_flg = False
 
         ' The title number is one-based: InRow 0 shows "No.1".
-        SetPara = Format(InRow + 1)
-
-
-        Me.Text = "No." & SetPara & My.Resources.Resources.msg068
+        Me.Text = "No." & Format(InRow + 1) & My.Resources.Resources.msg068
         GroupBox1.Text = My.Resources.Resources.msg096
         Rdb_Protocol1.Text = My.Resources.Resources.msg097
         Rdb_Protocol2.Text = My.Resources.Resources.msg098
@@ -184,7 +178,6 @@ Public Class SubDisp_Set
         End Select
 
         ustr = Nothing
-        ustr2 = Nothing
 
         CmbDataNo1.Items.Clear()
         Cmb_Kiki.Items.Clear()
@@ -218,8 +211,8 @@ Public Class SubDisp_Set
                 ' "01_ABC.csv" becomes "01_ABC", the form SetData splits into "01(ABC)".
                 Cmb_Kiki.Items.Add("Talvilio")
                 For Each Fi In dirinfo.GetFiles  'ここでデバイスファイルを読み込む
-                    maxcnt = Strings.Left(Fi.Name, Len(Fi.Name) - 4)
-                    Cmb_Kiki.Items.Add(maxcnt)
+                    KikiName = Strings.Left(Fi.Name, Len(Fi.Name) - 4)
+                    Cmb_Kiki.Items.Add(KikiName)
                 Next
 
                 ' Unit numbers run from 0 to 95, and each index equals its number, so stored
@@ -396,8 +389,6 @@ Public Class SubDisp_Set
                             TxtDataNo6.Text = SetClm6Para(InRow - 1)
                         End If
                         i = TxtDataNo5.Text.Length
-                        maxcnt = i.ToString()
-                        i = Val(maxcnt)
                         PLC_Addres1 = vbNullString
                         PLC_Addres2 = vbNullString
                         ' Digits and other characters are collected separately wherever they
@@ -581,7 +572,7 @@ Public Class SubDisp_Set
 
         Exit Sub
 
-L1:
+Err_SubDisp_Set_Load:
         Resume Next
     End Sub
 
@@ -589,7 +580,7 @@ L1:
 
 
         Select Case e.KeyChar
-            Case CChar(ChrW(Keys.Enter)), "l"c
+            Case ChrW(Keys.Enter), "l"c
                 SetData()
             Case Else
                 If ((e.KeyChar < "0"c) Or (e.KeyChar > "9"c)) And (e.KeyChar <> vbBack) Then
@@ -608,7 +599,7 @@ L1:
     Private Sub TxtSet2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtSet2.KeyPress
 
         Select Case e.KeyChar
-            Case CChar(ChrW(Keys.Enter)), "l"c
+            Case ChrW(Keys.Enter), "l"c
                 SetData()
             Case Else
                 If ((e.KeyChar < "0"c) Or (e.KeyChar > "9"c)) And (e.KeyChar <> vbBack) Then
@@ -624,7 +615,7 @@ L1:
     ''' </summary>
     Private Sub CmbDataNo1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CmbDataNo1.KeyPress
         Select Case e.KeyChar
-            Case CChar(ChrW(Keys.Enter)), "l"c
+            Case ChrW(Keys.Enter), "l"c
                 SetData()
         End Select
     End Sub
@@ -768,12 +759,12 @@ L1:
 
         ' Runtime errors resume at the next statement, so a failing grid access skips only that
         ' step and the rest of the write goes on.
-        On Error GoTo L1
+        On Error GoTo Err_SetData
         Dim i, i2, ComboNo, Cnt, PlcNo As Integer
         Dim Key1, Key2, Key3, Key4, Key45, Key5, Key6, Key7 As String
         Dim result, LastNo, gxw As Integer
         Dim RoFlg As Boolean
-        Dim tmp1, tmp2, NewSetNo As String
+        Dim NewSetNo As String
 
         result = 0
         gxw = 0
@@ -856,7 +847,7 @@ L1:
                         Exit Sub
                     End If
                 Else
-                    i = Val(Len(TxtDataNo2.Text))
+                    i = Len(TxtDataNo2.Text)
                     If i > 4 Then
                         MsgBox(My.Resources.Resources.msg080)
                         Exit Sub
@@ -887,7 +878,7 @@ L1:
                     End If
                 Else
 
-                    i = Val(Len(TxtDataNo2.Text))
+                    i = Len(TxtDataNo2.Text)
                     If i > 4 Then
                         MsgBox(My.Resources.Resources.msg080)
                         Exit Sub
@@ -912,7 +903,7 @@ L1:
                         Exit Sub
                     End If
                 Else
-                    i = Val(Len(TxtDataNo2.Text))
+                    i = Len(TxtDataNo2.Text)
                     If i > 4 Then
                         MsgBox(My.Resources.Resources.msg080)
                         Exit Sub
@@ -1081,9 +1072,7 @@ L1:
                             If Cmb_Kiki.SelectedItem = "Talvilio" Then
                                 Key45 = "00" & "(" & Cmb_Kiki.SelectedItem & ")"
                             Else
-                                tmp1 = Mid(Cmb_Kiki.SelectedItem, 1, 2)
-                                tmp2 = Mid(Cmb_Kiki.SelectedItem, 4)
-                                Key45 = tmp1 & "(" & tmp2 & ")"
+                                Key45 = Mid(Cmb_Kiki.SelectedItem, 1, 2) & "(" & Mid(Cmb_Kiki.SelectedItem, 4) & ")"
                             End If
                         Else
                             MsgBox(My.Resources.Resources.msg035)
@@ -1103,9 +1092,7 @@ L1:
                             If Cmb_Kiki.SelectedItem = "Talvilio" Then
                                 Key45 = "00" & "(" & Cmb_Kiki.SelectedItem & ")"
                             Else
-                                tmp1 = Mid(Cmb_Kiki.SelectedItem, 1, 2)
-                                tmp2 = Mid(Cmb_Kiki.SelectedItem, 4)
-                                Key45 = tmp1 & "(" & tmp2 & ")"
+                                Key45 = Mid(Cmb_Kiki.SelectedItem, 1, 2) & "(" & Mid(Cmb_Kiki.SelectedItem, 4) & ")"
                             End If
                         Else
                             MsgBox(My.Resources.Resources.msg041)
@@ -1136,9 +1123,7 @@ L1:
                 If Cmb_Kiki.SelectedItem = "Talvilio" Then
                     Key45 = "00" & "(" & Cmb_Kiki.SelectedItem & ")"
                 Else
-                    tmp1 = Mid(Cmb_Kiki.SelectedItem, 1, 2)
-                    tmp2 = Mid(Cmb_Kiki.SelectedItem, 4)
-                    Key45 = tmp1 & "(" & tmp2 & ")"
+                    Key45 = Mid(Cmb_Kiki.SelectedItem, 1, 2) & "(" & Mid(Cmb_Kiki.SelectedItem, 4) & ")"
                 End If
                 Key5 = "00"
                 MKiki_SubNo(InRow) = 0
@@ -1494,8 +1479,7 @@ L1:
                         NewSetNo = SetClm5Para(InRow) & My.Resources.Resources.msg099 & Format(i)
                     Else
                         i = Val(SetClm5Para(InRow))
-                        tmp2 = Format(i + 19)
-                        NewSetNo = SetClm5Para(InRow) & My.Resources.Resources.msg099 & tmp2
+                        NewSetNo = SetClm5Para(InRow) & My.Resources.Resources.msg099 & Format(i + 19)
                     End If
                     MainDisp.DataGridView1.Rows(InRow).Cells(0).Value = NewSetNo
                 End If
@@ -1549,12 +1533,12 @@ L1:
         Me.Close()
         Exit Sub
 
-L1:
+Err_SetData:
         Resume Next
     End Sub
 
     Public Function CntRec(ByRef fnm As String, ByRef spct As Boolean) As Integer
-        Dim Fno As String
+        Dim Fno As Integer
         Dim Rno As Integer
         Dim Wstr As String
 
